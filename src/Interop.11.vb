@@ -236,6 +236,21 @@ Partial Public Class Interop
                 End Try
             End Sub
 
+            ''' <summary>
+            ''' Carries Login's arguments to the login thread.
+            ''' </summary>
+            Private Class ThreadParameters
+                Public susername As String
+                Public spassword As String
+                Public Server As String
+                Public Port As String
+                Public Client As Client
+
+                Public Sub doLogin()
+                    Client.doLogin(susername, spassword, Server, Port)
+                End Sub
+            End Class
+
 #Region "Connect"
             Public Function ConnectToServer(ByVal hostname As String, ByVal port As String) As Boolean
                 Try

@@ -43,7 +43,7 @@ Partial Public Class Interop
                         Next
                     Next
 
-                    RaiseEvent GroupHuntGroupGetInstanceListResponse(huntGroupTable)
+                    RaiseEvent GroupHuntGroupGetInstanceListResponse(Me, huntGroupTable)
                 Catch ex As Exception
                     ' Any parse failure only reaches Debug.Print, which is compiled out of Release
                     ' builds. The event is not raised, so listeners get no reply at all, not even
@@ -156,7 +156,7 @@ Partial Public Class Interop
                     ' The argument order must match
                     ' GroupHuntGroupGetInstanceResponse17EventHandler exactly. All values are
                     ' passed as strings, so a swap of two values is not caught when compiling.
-                    RaiseEvent GroupHuntGroupGetInstanceResponse17(policy, huntAfterNoAnswer, noAnswerNumberOfRings, forwardAfterTimeout, forwardTimeoutSeconds,
+                    RaiseEvent GroupHuntGroupGetInstanceResponse17(Me, policy, huntAfterNoAnswer, noAnswerNumberOfRings, forwardAfterTimeout, forwardTimeoutSeconds,
                                                                    forwardToPhoneNumber,
                                                                    allowCallWaitingForAgents,
                                                                    name,
@@ -199,7 +199,7 @@ Partial Public Class Interop
                                 instantGroupCallTable.Add(node.InnerXml)
                         End Select
                     Next
-                    RaiseEvent GroupCallPickupGetInstanceListResponse(instantGroupCallTable)
+                    RaiseEvent GroupCallPickupGetInstanceListResponse(Me, instantGroupCallTable)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -245,7 +245,7 @@ Partial Public Class Interop
                         Next
                     Next
 
-                    RaiseEvent GroupCallPickupGetInstancResponse(userTable)
+                    RaiseEvent GroupCallPickupGetInstancResponse(Me, userTable)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -292,7 +292,7 @@ Partial Public Class Interop
                         Next
                     Next
 
-                    RaiseEvent GroupInstantGroupCallGetInstanceListResponse(instantGroupCallTable)
+                    RaiseEvent GroupInstantGroupCallGetInstanceListResponse(Me, instantGroupCallTable)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -347,7 +347,7 @@ Partial Public Class Interop
                         End Select
                     Next
                     ' Rows whose type or level never arrived still hold DBNull in those cells.
-                    RaiseEvent GroupScheduleGetListResponse(table)
+                    RaiseEvent GroupScheduleGetListResponse(Me, table)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -378,7 +378,7 @@ Partial Public Class Interop
                                 eventNameList.Add(node.InnerXml)
                         End Select
                     Next
-                    RaiseEvent GroupScheduleGetEventListResponse(eventNameList)
+                    RaiseEvent GroupScheduleGetEventListResponse(Me, eventNameList)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -492,7 +492,7 @@ Partial Public Class Interop
                     Next
                     ' Argument order must match GroupScheduleGetEventResponseEventHandler. Absent
                     ' parts are raised as "".
-                    RaiseEvent GroupScheduleGetEventResponse(startDate, startTimeHour, startTimeMinute, endDate, endTimeHour, endTimeMinute, recurrence, recurForEverBool, weeklyValuesList)
+                    RaiseEvent GroupScheduleGetEventResponse(Me, startDate, startTimeHour, startTimeMinute, endDate, endTimeHour, endTimeMinute, recurrence, recurForEverBool, weeklyValuesList)
                 Catch ex As Exception
                     Debug.Print(ex.Message)
                 End Try
@@ -591,7 +591,7 @@ Partial Public Class Interop
                     Next
                     ' These 22 strings must follow the handler's parameter order exactly. Swapping
                     ' two same-typed values would still compile but assign the wrong settings.
-                    RaiseEvent GroupCallCenterGetInstanceResponse17(serviceInstanceProfile,
+                    RaiseEvent GroupCallCenterGetInstanceResponse17(Me, serviceInstanceProfile,
                                                                     callCenterType,
                                                                     policy,
                                                                     enableVideo,

@@ -16,11 +16,6 @@ Partial Public Class Interop
             Private Shared socketexception As Exception
             Private Shared tcpConn As System.Net.Sockets.TcpClient
             Private ProcessThread As System.Threading.Thread
-            Private Username As String
-            Private Password As String
-            Private UID As String
-            Private Server As String
-            Private Port As String
             Private SessionDT As DataTable
             ''' <summary>
             ''' Public and Shared, so any code can read or change it without a Client instance. It

@@ -32,7 +32,7 @@ Partial Public Class Interop
             Dim LargeBuff As Boolean = False
             'Private to hold non processed Buffer 
             Dim XMLBuffer As String = ""
-            Private Sub Raise(ByVal [event] As [Delegate], ByVal data As Object())
+            Private Sub Raise(ByVal [event] As [Delegate], ByVal ParamArray data As Object())
                 If [event] IsNot Nothing Then
                     For Each handler As [Delegate] In [event].GetInvocationList()
                         Dim synch As ComponentModel.ISynchronizeInvoke = _

@@ -148,7 +148,7 @@ Partial Public Class Interop
             ''' calling thread, which may be a socket or timer thread. An exception from a handler
             ''' is discarded and skips the handlers after it.
             ''' </summary>
-            Private Sub Raise(ByVal [event] As [Delegate], ByVal data As Object())
+            Private Sub Raise(ByVal [event] As [Delegate], ByVal ParamArray data As Object())
                 Try
                     If [event] Is Nothing Then
                         Return
