@@ -526,7 +526,7 @@ Public Class XMLResp
         End Function
 
         Public Shared Function UserGetListInGroupRequest(ByVal serviceProviderId As String, ByVal GroupId As String, ByVal xmlns As String)
-            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserGetListInGroupRequest"" echo=""UserGetListInGroupRequest"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><serviceProviderId>" & serviceProviderId & "</serviceProviderId><GroupId>" & GroupId & "</GroupId></command></BroadsoftDocument>"""
+            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserGetListInGroupRequest"" echo=""UserGetListInGroupRequest"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><serviceProviderId>" & serviceProviderId & "</serviceProviderId><groupId>" & GroupId & "</groupId></command></BroadsoftDocument>"""
             Return query
         End Function
         Public Shared Function GroupCallCenterGetAgentListRequest(ByVal serviceUserId As String, ByVal xmlns As String)

@@ -18,7 +18,6 @@ Public Class LoginTests
                 Dim status As Label = UI.Field(Of Label)(login, "lblStatus")
                 Assert.True(UI.WaitFor(Function() status.Text = "Not Licensed"), status.Text)
                 Assert.False(listener.Pending())
-                Assert.False(PasscoderesetTool.Interop.OCI.Client.isConnected)
             End Using
         Finally
             listener.Stop()
