@@ -448,7 +448,7 @@ Partial Public Class Interop
             ''' address.
             ''' </summary>
             Public Function UserModifyRequest16(ByVal UserID As String, ByVal emailAddress As String) As Boolean
-                Dim strCMd As String = XMLResp.OCI.UserModifyRequest16(UserID, emailAddress, xmlns)
+                Dim strCMd As String = XMLResp.OCI.UserModifyRequest16(UserID, emailAddress, False, xmlns)
                 If SendData(strCMd) = True Then
                     Return True
                 Else

@@ -36,7 +36,7 @@ Partial Public Class Interop
                 If [event] IsNot Nothing Then
                     For Each handler As [Delegate] In [event].GetInvocationList()
                         Dim synch As ComponentModel.ISynchronizeInvoke = _
-                            CType(handler.Target, ComponentModel.ISynchronizeInvoke)
+                            TryCast(handler.Target, ComponentModel.ISynchronizeInvoke)
 
                         If (Not synch Is Nothing) AndAlso synch.InvokeRequired Then
                             synch.BeginInvoke(handler, data)

@@ -232,7 +232,7 @@ Partial Public Class Interop
             End Sub
 
             Public Function UserCallWaitingModifyRequest(ByVal userId As String, ByVal isactive As String) As Boolean
-                Dim sXML As String = XMLResp.OCI.UserCallWaitingModifyRequest(userId, xmlns, "false")
+                Dim sXML As String = XMLResp.OCI.UserCallWaitingModifyRequest(userId, xmlns, isactive)
                 If SendData(sXML) = True Then
                     Return True
                 End If
@@ -310,60 +310,33 @@ Partial Public Class Interop
 
             Private Sub Client_UserSharedCallAppearanceGetResponse14sp2(ByVal SessionID As String, ByVal nodes As System.Xml.XmlNodeList)
                 Try
-                    Dim multipleCallArrangementIsActiveExists As Boolean
-                    Dim allowSCACallRetrieveExists As Boolean
-                    Dim alertAllAppearancesForClickToDialCallsExists As Boolean
-                    Dim allowBridgingBetweenLocationsExists As Boolean
-                    Dim _allowBridgingBetweenLocations As String
-                    Dim _multipleCallArrangementIsActive As String
-
-                    Dim _allowSCACallRetrieve As Boolean
+                    Dim alertAllAppearancesForClickToDialCalls As Boolean
+                    Dim maxAppearances As String = ""
+                    Dim allowSCACallRetrieve As Boolean
+                    Dim enableMultipleCallArrangement As Boolean
+                    Dim multipleCallArrangementIsActive As Boolean
+                    Dim allowBridgingBetweenLocations As Boolean
+                    Dim bridgeWarningTone As String = ""
                     ' Columns are created from the reply's colHeading values, so the table has no
                     ' fixed schema and consumers have to look columns up by those names.
                     Dim endpointTable As New DataTable("endpointTable")
 
                     For Each node As Xml.XmlNode In nodes
                         Select Case node.Name
-                            Case CStr(multipleCallArrangementIsActiveExists)
-                                If node.InnerXml = "True" Then
-                                    multipleCallArrangementIsActiveExists = True
-                                End If
-                                If node.InnerXml = "False" Then
-                                    multipleCallArrangementIsActiveExists = False
-                                End If
-                            Case _multipleCallArrangementIsActive
-                                _multipleCallArrangementIsActive = node.InnerXml
-                            Case CStr(allowSCACallRetrieveExists)
-                                If node.InnerXml = "True" Then
-                                    allowSCACallRetrieveExists = True
-                                End If
-                                If node.InnerXml = "False" Then
-                                    allowSCACallRetrieveExists = False
-                                End If
-                            Case CStr(_allowSCACallRetrieve)
-                                If node.InnerXml = "True" Then
-                                    _allowSCACallRetrieve = True
-                                End If
-                                If node.InnerXml = "False" Then
-                                    _allowSCACallRetrieve = False
-                                End If
-                            Case CStr(alertAllAppearancesForClickToDialCallsExists)
-                                If node.InnerXml = "True" Then
-                                    alertAllAppearancesForClickToDialCallsExists = True
-                                End If
-                                If node.InnerXml = "False" Then
-                                    alertAllAppearancesForClickToDialCallsExists = False
-                                End If
-                            Case CStr(allowBridgingBetweenLocationsExists)
-                                If node.InnerXml = "True" Then
-                                    allowBridgingBetweenLocationsExists = True
-                                End If
-                                If node.InnerXml = "False" Then
-                                    allowBridgingBetweenLocationsExists = False
-                                End If
-                            Case _allowBridgingBetweenLocations
-                                _allowBridgingBetweenLocations = node.InnerXml
-
+                            Case "alertAllAppearancesForClickToDialCalls"
+                                alertAllAppearancesForClickToDialCalls = CBool(node.InnerXml)
+                            Case "maxAppearances"
+                                maxAppearances = node.InnerXml
+                            Case "allowSCACallRetrieve"
+                                allowSCACallRetrieve = CBool(node.InnerXml)
+                            Case "enableMultipleCallArrangement"
+                                enableMultipleCallArrangement = CBool(node.InnerXml)
+                            Case "multipleCallArrangementIsActive"
+                                multipleCallArrangementIsActive = CBool(node.InnerXml)
+                            Case "allowBridgingBetweenLocations"
+                                allowBridgingBetweenLocations = CBool(node.InnerXml)
+                            Case "bridgeWarningTone"
+                                bridgeWarningTone = node.InnerXml
                         End Select
                         ' This inner loop runs for every top-level node, whatever the Select Case
                         ' matched, so the endpoint table is built from any node whose children are
@@ -395,11 +368,10 @@ Partial Public Class Interop
 
                     Next
 
-                    ' Handlers receive these values by position: sender, the call arrangement
-                    ' flag, its string, the retrieve flag, the retrieve value, the click-to-dial
-                    ' flag, the endpoint table, the bridging flag, then the bridging string.
-                    ' Changing the order breaks every handler of this event.
-                    Raise(UserSharedCallAppearanceGetResponse14sp2Event, New Object() {Me, multipleCallArrangementIsActiveExists, _multipleCallArrangementIsActive, allowSCACallRetrieveExists, _allowSCACallRetrieve, alertAllAppearancesForClickToDialCallsExists, endpointTable, allowBridgingBetweenLocationsExists, _allowBridgingBetweenLocations})
+                    ' Handlers receive these values by position, in the order of
+                    ' UserSharedCallAppearanceGetResponse14sp2EventHandler. Changing the order breaks
+                    ' every handler of this event.
+                    Raise(UserSharedCallAppearanceGetResponse14sp2Event, New Object() {Me, alertAllAppearancesForClickToDialCalls, maxAppearances, allowSCACallRetrieve, enableMultipleCallArrangement, multipleCallArrangementIsActive, endpointTable, allowBridgingBetweenLocations, bridgeWarningTone})
                 Catch ex As Exception
 
                 End Try

@@ -419,6 +419,9 @@ Partial Public Class Interop
                     Dim activeCallPark As String = "" 'isActiveDuringCallPark
                     Dim activeBusyCamp As String = "" 'isActiveDuringBusyCampOn
                     Dim enableVideo As String = ""  'enableVideo
+                    Dim source As String = ""
+                    Dim useAlternateSource As String = "" 'useAlternateSourceForInternalCalls
+                    Dim internalSource As String = ""
 
                     For Each n As System.Xml.XmlNode In nodes
                         Select Case n.Name
@@ -444,12 +447,14 @@ Partial Public Class Interop
                                 '<mediaFileName>MOH-Short-guitar.wav</mediaFileName>
                                 '<fileLength>2018</fileLength>
                                 ' source As MusicOnHoldMediaFileKey
-                                For Each p As System.Xml.XmlNode In n.ChildNodes
-                                Next
-
+                                source = n.InnerXml
+                            Case "useAlternateSourceForInternalCalls"
+                                useAlternateSource = n.InnerXml
+                            Case "internalSource"
+                                internalSource = n.InnerXml
                         End Select
                     Next
-
+                    Raise(GroupMusicOnHoldGetInstanceResponse16Event, New Object() {Me, user_id, activeCallHold, activeCallPark, activeBusyCamp, enableVideo, source, useAlternateSource, internalSource})
 
                 Catch ex As Exception
 

@@ -825,7 +825,7 @@ Public Class XMLResp
             Dim xml_department As String = ""
 
             If department <> "" Then
-                xml_department = ""
+                xml_department = "<department>" & department & "</department>"
             End If
 
             If isActiveDuringBusyCampOn Then

@@ -18,6 +18,7 @@ Public Class ServerStandIn
     Private ReadOnly data As XElement
     Private ReadOnly ociListener As Net.Sockets.TcpListener
     Private ReadOnly capListener As Net.Sockets.TcpListener
+    Private ReadOnly lastCommands As New Dictionary(Of String, XmlElement)
     Private callCount As Integer
 
     Public Shared Sub Main(ByVal args() As String)
@@ -50,6 +51,15 @@ Public Class ServerStandIn
             Return CType(capListener.LocalEndpoint, Net.IPEndPoint).Port
         End Get
     End Property
+
+    ''' <summary>
+    ''' The last provisioning command of the given type that a client sent, or Nothing.
+    ''' </summary>
+    Public Function LastCommand(ByVal commandType As String) As XmlElement
+        SyncLock lastCommands
+            Return If(lastCommands.ContainsKey(commandType), lastCommands(commandType), Nothing)
+        End SyncLock
+    End Function
 
     Public Sub Start()
         ociListener.Start()
@@ -123,6 +133,9 @@ Public Class ServerStandIn
         Dim sessionId As String = request.DocumentElement("sessionId", "").InnerXml
         Dim echo As String = Security.SecurityElement.Escape(command.GetAttribute("echo"))
         Dim type As String = command.GetAttribute("type", XsiNamespace)
+        SyncLock lastCommands
+            lastCommands(type) = command
+        End SyncLock
         Dim reply As String
         Try
             Dim replyType As String = type.Replace("Request", "Response")
