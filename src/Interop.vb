@@ -13,8 +13,8 @@ Partial Public Class Interop
             ''' Password from it and write EncryptPass, UserType, SessionKey and UID back.
             ''' </summary>
             Private SessionDT As DataTable
-            Private Event UserLoggedIn As UserLoggedInEventHandler
-            Private Event UserLoggedOut As UserLoggedOutEventHandler
+            Public Event UserLoggedIn As UserLoggedInEventHandler
+            Public Event UserLoggedOut As UserLoggedOutEventHandler
 
             'Outbound Commands
 
@@ -365,6 +365,7 @@ Partial Public Class Interop
             Public Function CustOriginatedTraceCall(ByVal CallID As String, ByVal ResponseRequested As Boolean) As Object
                 Dim params As New ArrayList
                 Dim Stream As String
+                params.Add(CallID)
                 Stream = XMLResp.CAP.CallAction(Username, ActionType.CustOriginatedTraceCall, ActionParamName.Number, CallID, ResponseRequested, params)
                 If SendData(Stream) = True Then
                     Return True
@@ -407,6 +408,7 @@ Partial Public Class Interop
                     ' tcpConn and isConnected are Shared, so a logout closes the connection
                     ' and clears the flag for every Client instance. Both are reset before the
                     ' event fires, so handlers already see the disconnected state.
+                    SessionTimer.Stop()
                     tcpConn.Close()
                     isConnected = False
                     Raise(UserLoggedOutEvent, Me, Username, UID, Interop.CAP.LogoutReason.Requested)
