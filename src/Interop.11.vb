@@ -274,6 +274,7 @@ Partial Public Class Interop
                             xmlns = endPointParts(0) & "--" & SessionKey
                             'startListening
                             isConnected = True
+                            ReadDecoder = System.Text.Encoding.UTF8.GetDecoder()
                             TCPSock_ServerConnectedEvent(tcpConn)
                             Dim result As IAsyncResult = tcpConn.GetStream().BeginRead(byReadBuffer, 0, BYTES_TO_READ, New AsyncCallback(AddressOf doRead), tcpConn)
                             ' WaitOne blocks the calling thread until this first read
@@ -300,11 +301,13 @@ Partial Public Class Interop
 
 #Region "Logout"
             ''' <summary>
-            ''' Only clears the Shared isConnected flag, which every Client sees. The socket is
-            ''' not touched, and the result is always True.
+            ''' Clears the Shared isConnected flag, which every Client sees, before the connection
+            ''' is closed, so the close is not reported as a dropped connection.
             ''' </summary>
             Public Function Logout() As Object
                 isConnected = False
+                tcpConn.Close()
+                Raise(UserLoggedOutEvent, Me, Username, UID, LogoutReason.Requested)
                 Return True
             End Function
 #End Region
@@ -428,7 +431,7 @@ Partial Public Class Interop
             ''' picks the password form, and two strings pick the email-only form.
             ''' </summary>
             Public Function UserModifyRequest16(ByVal UserID As String, ByVal newPassword As String, ByVal useYahoo As Boolean) As Boolean
-                Dim strCmd As String = XMLResp.OCI.UserModifyRequest16(UserID, newPassword, useYahoo, xmlns)
+                Dim strCmd As String = XMLResp.OCI.UserModifyRequest16(UserID, newPassword, xmlns)
                 If SendData(strCmd) = True Then
                     Return True
                 Else

@@ -93,21 +93,18 @@ Partial Public Class Interop
                     For Each node As XmlNode In nodes
                         Select Case node.Name
                             Case "serviceInstanceProfile"
-                                ' All nine children of serviceInstanceProfile must be present.
-                                ' SelectSingleNode gives Nothing for an absent one, and .InnerXml
-                                ' on Nothing throws, so nothing from this reply is raised. The
-                                ' schedule event handler below checks for Nothing instead.
-                                name = node.SelectSingleNode("name").InnerXml
-                                callingLineIdLastName = node.SelectSingleNode("callingLineIdLastName").InnerXml
-                                callingLineIdFirstName = node.SelectSingleNode("callingLineIdFirstName").InnerXml
-                                hiraganaLastName = node.SelectSingleNode("hiraganaLastName").InnerXml
-                                hiraganaFirstName = node.SelectSingleNode("hiraganaFirstName").InnerXml
+                                ' An absent child of serviceInstanceProfile reads as empty.
+                                name = If(node.SelectSingleNode("name")?.InnerXml, "")
+                                callingLineIdLastName = If(node.SelectSingleNode("callingLineIdLastName")?.InnerXml, "")
+                                callingLineIdFirstName = If(node.SelectSingleNode("callingLineIdFirstName")?.InnerXml, "")
+                                hiraganaLastName = If(node.SelectSingleNode("hiraganaLastName")?.InnerXml, "")
+                                hiraganaFirstName = If(node.SelectSingleNode("hiraganaFirstName")?.InnerXml, "")
 
-                                UserPhoneNumber = node.SelectSingleNode("phoneNumber").InnerXml
-                                UserExtension = node.SelectSingleNode("extension").InnerXml
+                                UserPhoneNumber = If(node.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                UserExtension = If(node.SelectSingleNode("extension")?.InnerXml, "")
 
-                                TimeZone = node.SelectSingleNode("timeZone").InnerXml
-                                TimeZoneDisplayName = node.SelectSingleNode("timeZoneDisplayName").InnerXml
+                                TimeZone = If(node.SelectSingleNode("timeZone")?.InnerXml, "")
+                                TimeZoneDisplayName = If(node.SelectSingleNode("timeZoneDisplayName")?.InnerXml, "")
 
                             Case "policy"
                                 policy = node.InnerXml

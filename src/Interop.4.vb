@@ -15,6 +15,10 @@ Partial Public Class Interop
             Private Shared BytesRead As Integer
             Private Shared socketexception As Exception
             Private Shared tcpConn As System.Net.Sockets.TcpClient
+            ''' <summary>
+            ''' Decodes the reads of tcpConn, keeping a character split across two reads.
+            ''' </summary>
+            Private Shared ReadDecoder As System.Text.Decoder
             Private ProcessThread As System.Threading.Thread
             Private SessionDT As DataTable
             ''' <summary>

@@ -91,7 +91,7 @@ Partial Public Class Interop
                             ProcessXML(NewDataSubString)
 
                             'Remove this sub string from the buffer 
-                            XMLBuffer = XMLBuffer.Replace(NewDataSubString, "")
+                            XMLBuffer = XMLBuffer.Substring(NewDataSubString.Length)
                         Else
                             Exit While
                         End If
@@ -102,22 +102,35 @@ Partial Public Class Interop
 
             End Sub
 
+            ''' <summary>
+            ''' Reads the connection the read was posted on, which it carries as its state. A
+            ''' zero-byte read ends the reading; on the current connection it is a dropped one.
+            ''' </summary>
             Private Sub doRead(ByVal ar As IAsyncResult)
                 Dim rc As Integer
+                Dim conn As TcpClient = ar.AsyncState
                 Try
-                    rc = tcpConn.GetStream().EndRead(ar)
+                    rc = conn.GetStream().EndRead(ar)
                 Catch ex As Exception
                 End Try
 
                 If rc > 0 Then
                     Dim szReadData As String
+                    Dim chars(ReadDecoder.GetCharCount(byReadBuffer, 0, rc) - 1) As Char
 
-                    szReadData = System.Text.Encoding.UTF8.GetString(byReadBuffer, 0, rc)
-                    TCPSock_DataReceived(szReadData, tcpConn.Available, rc)
+                    ReadDecoder.GetChars(byReadBuffer, 0, rc, chars, 0)
+                    szReadData = New String(chars)
+                    TCPSock_DataReceived(szReadData, conn.Available, rc)
+                Else
+                    If conn Is tcpConn AndAlso isConnected Then
+                        isConnected = False
+                        Raise(UserLoggedOutEvent, Me, Username, UID, LogoutReason.ConnectionDrop)
+                    End If
+                    Exit Sub
                 End If
 
                 Try
-                    tcpConn.GetStream().BeginRead(byReadBuffer, 0, BYTES_TO_READ, AddressOf doRead, Nothing)
+                    conn.GetStream().BeginRead(byReadBuffer, 0, BYTES_TO_READ, AddressOf doRead, conn)
 
                 Catch ex As Exception
                 End Try

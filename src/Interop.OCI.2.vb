@@ -449,29 +449,27 @@ Partial Public Class Interop
                         Select Case nd.Name
                             Case "placed"
                                 Dim row As DataRow = placedCallLogsList.NewRow
-                                ' SelectSingleNode returns Nothing when the child element is
-                                ' absent. Reading InnerXml from it then throws, so one incomplete
-                                ' log entry drops every list from this reply.
-                                row(0) = nd.SelectSingleNode("countryCode").InnerXml
-                                row(1) = nd.SelectSingleNode("phoneNumber").InnerXml
-                                row(2) = nd.SelectSingleNode("name").InnerXml
-                                row(3) = nd.SelectSingleNode("time").InnerXml
+                                ' An absent child element reads as empty.
+                                row(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
+                                row(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                row(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
+                                row(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
                                 placedCallLogsList.Rows.Add(row)
 
                             Case "received"
                                 Dim rows As DataRow = receivedCallLogsList.NewRow
-                                rows(0) = nd.SelectSingleNode("countryCode").InnerXml
-                                rows(1) = nd.SelectSingleNode("phoneNumber").InnerXml
-                                rows(2) = nd.SelectSingleNode("name").InnerXml
-                                rows(3) = nd.SelectSingleNode("time").InnerXml
+                                rows(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
+                                rows(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                rows(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
+                                rows(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
                                 receivedCallLogsList.Rows.Add(rows)
 
                             Case "missed"
                                 Dim rowz As DataRow = missedCallLogsList.NewRow
-                                rowz(0) = nd.SelectSingleNode("countryCode").InnerXml
-                                rowz(1) = nd.SelectSingleNode("phoneNumber").InnerXml
-                                rowz(2) = nd.SelectSingleNode("name").InnerXml
-                                rowz(3) = nd.SelectSingleNode("time").InnerXml
+                                rowz(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
+                                rowz(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                rowz(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
+                                rowz(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
                                 missedCallLogsList.Rows.Add(rowz)
 
                         End Select

@@ -24,6 +24,17 @@ Public Class OciClientTests
         Assert.Equal("alice.archer@velmelix.test", userModify("emailAddress").InnerText)
         Assert.Null(userModify("newPassword"))
 
+        modified = False
+        client.UserModifyRequest16("alice@velmelix.test", "New-Pass2", False)
+        Await(Function() modified)
+        userModify = StandIn.Server.LastCommand("UserModifyRequest16")
+        Assert.Equal("New-Pass2", userModify("newPassword").InnerText)
+        Assert.Null(userModify("emailAddress"))
+
+        client.UserVoiceMessagingUserModifyVoiceManagementRequest("alice@velmelix.test", True, "Unified Voice and Email Messaging", "", True, False, "", False, "", False, "", False, False, True, True)
+        Await(Function() StandIn.Server.LastCommand("UserVoiceMessagingUserModifyVoiceManagementRequest") IsNot Nothing)
+        Assert.Equal("true", StandIn.Server.LastCommand("UserVoiceMessagingUserModifyVoiceManagementRequest")("outOfPrimaryZoneRedirectToVoiceMail").InnerText)
+
         client.UserCallWaitingModifyRequest("alice@velmelix.test", "true")
         Await(Function() callWaitingModified)
         Assert.Equal("true", StandIn.Server.LastCommand("UserCallWaitingModifyRequest")("isActive").InnerText)
@@ -56,6 +67,35 @@ Public Class OciClientTests
         Assert.Equal({False, "Barge-In"}, got.Skip(6).ToArray())
         Dim endpoints As DataTable = got(5)
         Assert.Equal("alice_2@velmelix.test", endpoints.Rows(0)("Line/Port"))
+    End Sub
+
+    <Fact>
+    Public Sub RepliesWithoutOptionalElementsAreRaised()
+        Dim huntGroup As String() = Nothing
+        AddHandler client.GroupHuntGroupGetInstanceResponse17,
+            Sub(sender, policy, huntAfterNoAnswer, rings, forwardAfterTimeout, timeoutSeconds, forwardTo, callWaiting, name, lastName, firstName, hiraganaLastName, hiraganaFirstName, phoneNumber, extension, timeZone, timeZoneDisplayName, agents) huntGroup = {policy, name, hiraganaLastName, phoneNumber, extension, timeZone}
+        client.GroupHuntGroupGetInstanceRequest17("hunt-sales@velmelix.test")
+        Await(Function() huntGroup IsNot Nothing)
+        Assert.Equal({"Circular", "Sales Hunt", "", "", "", "Europe/Paris"}, huntGroup)
+
+        Dim logs As DataTable() = Nothing
+        AddHandler client.UserBasicCallLogsGetListResponse, Sub(sender, placed, received, missed) logs = {placed, received, missed}
+        client.UserBasicCallLogsGetListRequest("alice@velmelix.test")
+        Await(Function() logs IsNot Nothing)
+        Assert.Equal({1, 1, 1}, logs.Select(Function(t) t.Rows.Count).ToArray())
+        Assert.Equal(New Object() {"", "5550102", "", "2026-12-14T10:05:00"}, logs(1).Rows(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub LogoutClosesTheConnectionAndIsReportedOnce()
+        Dim reasons As New Concurrent.ConcurrentQueue(Of Interop.OCI.LogoutReason)
+        AddHandler client.UserLoggedOut, Sub(sender, userId, uid, reason) reasons.Enqueue(reason)
+        Dim connection As Net.Sockets.TcpClient = GetType(Interop.OCI.Client).GetField("tcpConn", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Assert.True(client.Logout())
+        UI.WaitFor(Function() False, 500)
+        Assert.Equal({Interop.OCI.LogoutReason.Requested}, reasons.ToArray())
+        Assert.Throws(Of ObjectDisposedException)(Function() connection.GetStream())
+        Assert.False(client.UserCallCenterGetRequest17("alice@velmelix.test"))
     End Sub
 
     <Fact>
@@ -102,6 +142,47 @@ Public Class OciClientTests
         client.GroupAccessDeviceGetListRequest(StandIn.ServiceProviderId, "Sales")
         Await(Function() got IsNot Nothing)
         Assert.Equal({"desk-101", "desk-102"}, got.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Device Name"))).ToArray())
+    End Sub
+
+End Class
+
+''' <summary>
+''' The provisioning client reading what a listener in the server's place writes.
+''' </summary>
+Public Class OciConnectionTests
+
+    Private ReadOnly client As New Interop.OCI.Client("")
+
+    Private Shared Function Reply(ByVal echo As String, ByVal type As String, ByVal body As String) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?><BroadsoftDocument protocol=""OCI"" xmlns=""C"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><sessionId xmlns="""">listener</sessionId>" &
+            "<command echo=""" & echo & """ xsi:type=""" & type & """ xmlns="""">" & body & "</command></BroadsoftDocument>" & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub RepliesJoinedOrSplitInReadsRaiseOneEventEach()
+        Dim resets As Integer = 0
+        Dim users As DataTable = Nothing
+        AddHandler client.UserPortalPasscodeModifyRequestResponse, Sub(sender) Threading.Interlocked.Increment(resets)
+        AddHandler client.UserGetListInGroupResponse, Sub(sender, table) users = table
+        Dim success As String = Reply("UserPortalPasscodeModifyRequest", "c:SuccessResponse", "")
+        Dim written As String = success & success & Reply("UserGetListInGroupRequest", "UserGetListInGroupResponse", "<userTable><colHeading>First Name</colHeading><row><col>Søren</col></row></userTable>")
+
+        Assert.True(client.ConnectToServer("127.0.0.1", Listener.Serve(False, Listener.Pieces(written, Listener.ByteOffset(written, "ø") + 1))))
+        Assert.True(UI.WaitFor(Function() users IsNot Nothing, 5000))
+        Assert.Equal(2, resets)
+        Assert.Equal("Søren", users.Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub AClosedConnectionIsReportedOnceAsADrop()
+        Dim reasons As New Concurrent.ConcurrentQueue(Of Interop.OCI.LogoutReason)
+        AddHandler client.UserLoggedOut, Sub(sender, userId, uid, reason) reasons.Enqueue(reason)
+
+        Assert.True(client.ConnectToServer("127.0.0.1", Listener.Serve(True, Listener.Pieces(Reply("UserPortalPasscodeModifyRequest", "c:SuccessResponse", "")))))
+        Assert.True(UI.WaitFor(Function() reasons.Count > 0, 5000))
+        UI.WaitFor(Function() False, 500)
+        Assert.Equal({Interop.OCI.LogoutReason.ConnectionDrop}, reasons.ToArray())
+        Assert.False(Interop.OCI.Client.isConnected)
     End Sub
 
 End Class
