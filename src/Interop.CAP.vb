@@ -41,6 +41,10 @@ Partial Public Class Interop
             ''' most BYTES_TO_READ (8192).
             ''' </summary>
             Private Shared byReadBuffer As Byte() = New Byte(8192) {}
+            ''' <summary>
+            ''' Decodes the reads of the connection, keeping a character split across two reads.
+            ''' </summary>
+            Private Shared ReadDecoder As Decoder
             Private Const BYTES_TO_READ As Integer = 8192
             Private Shared BytesRead As Integer
 
@@ -166,66 +170,25 @@ Partial Public Class Interop
             End Sub
 
             ''' <summary>
-            ''' This frames the byte stream into whole documents by splitting on the closing tag and
-            ''' adding the tag back to each complete piece. For example,
-            ''' "A&lt;/BroadsoftDocument&gt;B" processes "A&lt;/BroadsoftDocument&gt;" and keeps "B"
-            ''' in XMLBuffer until a later chunk completes it.
+            ''' This frames the text stream into whole documents: what arrives is added to XMLBuffer,
+            ''' each document ended by the closing tag is processed, and the rest is kept for the next
+            ''' read. For example, "A&lt;/BroadsoftDocument&gt;B" processes
+            ''' "A&lt;/BroadsoftDocument&gt;" and keeps "B" in XMLBuffer until a later chunk completes
+            ''' it.
             ''' </summary>
             Private Sub TCPSock_dataReceived(ByVal szData As String, ByVal dataavailable As Integer, ByVal dataread As Integer)
-                Dim xmlprotocol As String
-                Dim xmlCloseProtocol As String
-                Dim xmlCmdClose As String
-                Dim arrResults() As String
-                Dim arrCmdTest() As String
-                Dim x As Integer
-                Dim arrCmdCloseTest() As String
+                Dim xmlCloseProtocol As String = "</BroadsoftDocument>"
+                Dim endLoc As Integer
 
                 Try
-                    xmlprotocol = "<?xml"
-                    xmlCloseProtocol = ("</BroadsoftDocument>")
-                    xmlCmdClose = ("</command>")
-                    If szData <> Nothing And szData <> "" Then
-                        arrResults = szData.Split(New String() {xmlCloseProtocol}, StringSplitOptions.None)
-                        If arrResults.Length > 1 Then
-                            For x = 0 To arrResults.Length - 1
-                                If arrResults(x).Trim = "" Then GoTo NextItem
-                                ' The last piece has no closing tag after it. Unless it already
-                                ' contains "</command>", it is held as a partial document rather
-                                ' than parsed.
-                                If x = arrResults.Length - 1 And arrResults(x).Contains(xmlCmdClose) = False Then
-                                    XMLBuffer = arrResults(x).Trim
-                                Else
-                                    arrCmdCloseTest = (XMLBuffer & arrResults(x).Trim).Split(New String() {xmlCmdClose}, StringSplitOptions.None)
-                                    If arrCmdCloseTest.Length > 1 Then
-                                        ' If text follows "</command>" in the joined piece, the
-                                        ' piece is held in the buffer instead of being parsed.
-                                        If arrCmdCloseTest(1).Trim <> "" Then
-                                            XMLBuffer = XMLBuffer & arrResults(x).Trim
-                                        Else
-                                            ProcessXML(XMLBuffer & arrResults(x).Trim & (xmlCloseProtocol))
-                                            XMLBuffer = ""
-                                        End If
-                                    Else
-                                        ProcessXML(XMLBuffer & arrResults(x).Trim & (xmlCloseProtocol))
-                                        XMLBuffer = ""
-                                    End If
-                                End If
-NextItem:
-                            Next
-                        Else
-                            ' A chunk with no closing tag is accumulated. A chunk that starts with
-                            ' a new "<?xml" header replaces whatever was buffered.
-                            If arrResults(0).Trim <> "" Then
-                                If (XMLBuffer & arrResults(0).Trim).Contains(xmlCloseProtocol) Then
-                                    ProcessXML(XMLBuffer & arrResults(0).Trim) : XMLBuffer = ""
-                                ElseIf arrResults(0).Contains(xmlprotocol) Then
-                                    XMLBuffer = arrResults(0).Trim
-                                Else
-                                    XMLBuffer = XMLBuffer & arrResults(0).Trim
-                                End If
-                            End If
-                        End If
-                    End If
+                    XMLBuffer = XMLBuffer & szData
+                    endLoc = XMLBuffer.IndexOf(xmlCloseProtocol)
+                    While endLoc >= 0
+                        Dim document As String = XMLBuffer.Substring(0, endLoc + xmlCloseProtocol.Length)
+                        XMLBuffer = XMLBuffer.Substring(document.Length)
+                        ProcessXML(document.Trim)
+                        endLoc = XMLBuffer.IndexOf(xmlCloseProtocol)
+                    End While
                 Catch ex As Exception
                 End Try
             End Sub
@@ -381,13 +344,15 @@ NextItem:
                 Catch ex As Exception
 
                 End Try
-                ' A zero-byte read means the peer closed the stream. Nothing is passed on, but a
-                ' new read is still posted below.
+                ' A zero-byte read means the peer closed the stream: reading stops.
                 If iRx > 0 Then
-                    ' Each chunk is decoded on its own. A multi-byte UTF-8 character split across
-                    ' two reads will not decode to the original character.
-                    Dim receivedData As String = System.Text.Encoding.UTF8.GetString(byReadBuffer, 0, iRx)
-                    TCPSock_dataReceived(receivedData, tcpConn.Available, iRx)
+                    ' One decoder serves the connection, so a multi-byte UTF-8 character split
+                    ' across two reads is kept until its last byte arrives.
+                    Dim chars(ReadDecoder.GetCharCount(byReadBuffer, 0, iRx) - 1) As Char
+                    ReadDecoder.GetChars(byReadBuffer, 0, iRx, chars, 0)
+                    TCPSock_dataReceived(New String(chars), tcpConn.Available, iRx)
+                Else
+                    Exit Sub
                 End If
                 Try
                     tcpConn.GetStream.BeginRead(byReadBuffer, 0, BYTES_TO_READ, AddressOf doRead, Nothing)
@@ -420,10 +385,13 @@ NextItem:
             End Function
 
             Private Sub HeartBeat()
-                ' A failed send is reported as a logout with reason ConnectionDrop. This runs on a
-                ' timer thread, so Raise marshals the event to any UI handler.
+                ' A failed send is reported once as a logout with reason ConnectionDrop: the
+                ' heartbeat stops. This runs on a timer thread, so Raise marshals the event to any
+                ' UI handler.
                 Dim sCmd As String = XMLResp.CAP.serverStatusRequest(Me.UID)
                 If SendData(sCmd) = False Then
+                    SessionTimer.Stop()
+                    isConnected = False
                     Raise(UserLoggedOutEvent, New Object() {Me, Me.Username, Me.UID, LogoutReason.ConnectionDrop})
                 End If
             End Sub
@@ -473,9 +441,11 @@ NextItem:
                     Dim dInterval As Double
 
                     keys(0) = SessionDT.Columns("UserName")
-                    ' UserName is the key, so logging in twice with the same username on one
-                    ' instance throws ConstraintException when the row is added.
+                    ' UserName is the key: a user who logged in before on this instance gets a
+                    ' new row in place of the earlier one.
                     SessionDT.PrimaryKey = keys
+                    sessionRow = SessionDT.Rows.Find(sUsername)
+                    If sessionRow IsNot Nothing Then SessionDT.Rows.Remove(sessionRow)
                     sessionRow = SessionDT.NewRow
 
                     sessionRow("UserName") = sUsername
@@ -519,6 +489,8 @@ NextItem:
                             ' drops anything sent while isConnected is False, including the
                             ' authentication message.
                             isConnected = True
+                            ReadDecoder = System.Text.Encoding.UTF8.GetDecoder()
+                            XMLBuffer = ""
                             TCPSock_serverConnected(tcpConn)
                             ' This wait blocks Login with no timeout until the server sends its
                             ' first data or the read fails. The callback in doRead may still be

@@ -14,17 +14,21 @@ Public Class CapClientTests
         Dim client As New Client("")
         GetType(Client).GetField("Licensed", Hidden).SetValue(client, True)
         Dim session As New DataTable("SessionDT")
-        For Each name As String In {"UserName", "UserType", "Password", "UID", "EncryptPass", "SessionKey"}
+        For Each name As String In {"UserName", "UserType", "Password", "UID", "EncryptPass", "SessionKey", "ClientLicense"}
             session.Columns.Add(name)
         Next
         GetType(Client).GetField("SessionDT", Hidden).SetValue(client, session)
-        For Each name As String In "CallID extTrackingID CallCenterUserID State Personality RemoteName RemoteNumber RedirectFromName RedirectFromNumber RedirectToNumber RedirectToReason CallStartTime CallAnswerTime OriginalCalledNumber CallWaitTime LongestWaitTime".Split(" "c)
-            client.ActiveCalls.Columns.Add(name)
+        ' The columns of the licensed constructor, in its order.
+        For Each name As String In "DateTime CallID extTrackingID CallCenterUserID ReleaseCause RemoteName RemoteNumber RedirectFromName RedirectFromNumber RedirectToNumber RedirectToReason CallStartTime CallAnswerTime OriginalCalledNumber CallWaitTime LongestWaitTime".Split(" "c)
             client.CallHistory.Columns.Add(name)
         Next
-        With client.ActiveCalls.Columns.Add("RecordID", GetType(Integer))
+        For Each name As String In "RecordID CallID extTrackingID CallCenterUserID State Personality RemoteName RemoteNumber RedirectFromName RedirectFromNumber RedirectToNumber RedirectToReason CallStartTime CallAnswerTime OriginalCalledNumber CallWaitTime LongestWaitTime".Split(" "c)
+            client.ActiveCalls.Columns.Add(name)
+        Next
+        With client.ActiveCalls.Columns("RecordID")
             .AutoIncrement = True
             .AutoIncrementSeed = 1
+            .AutoIncrementStep = 1
         End With
         client.ActiveCalls.PrimaryKey = {client.ActiveCalls.Columns("CallID")}
         Return client
@@ -118,14 +122,50 @@ Public Class CapClientTests
     End Sub
 
     <Fact>
-    Public Sub LogoutIsReportedAsRequestedAndEndsTheHeartbeat()
+    Public Sub LogoutIsReportedAsRequestedEndsTheHeartbeatAndTheUserLogsInAgain()
         Dim client As Client = LoggedIn()
         Dim reasons As New Concurrent.ConcurrentQueue(Of LogoutReason)
+        Dim logins As Integer = 0
         AddHandler client.UserLoggedOut, Sub(sender, userId, uid, reason) reasons.Enqueue(reason)
+        AddHandler client.UserLoggedIn, Sub(sender, userId, uid) Threading.Interlocked.Increment(logins)
         CType(GetType(Client).GetField("_SessionTimer", Hidden).GetValue(client), Timers.Timer).Interval = 100
         Assert.True(client.Logout())
         UI.WaitFor(Function() False, 600)
         Assert.Equal({LogoutReason.Requested}, reasons.ToArray())
+
+        Assert.True(Login(client, "Agent-Pass1"))
+        Assert.True(UI.WaitFor(Function() logins = 1, 5000))
+    End Sub
+
+    Private Shared Function QueueUpdate(ByVal ParamArray names As String()) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?><BroadsoftDocument protocol=""CAP"" version=""17.0""><command commandType=""queueUpdate""><commandData><user id=""queue@velmelix.test"" userUid=""q1""/><queue updateReason=""callAdded"">" &
+            String.Concat(names.Select(Function(name, i) "<queueCall callId=""queued-" & i & """><remoteName>" & name & "</remoteName></queueCall>")) & "</queue></commandData></command></BroadsoftDocument>" & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub UpdatesSplitAcrossReadsArriveWhole()
+        Dim client As Client = BehindTheLicenceCheck()
+        Dim updates As New Concurrent.ConcurrentQueue(Of String())
+        AddHandler client.queueUpdate, Sub(sender, userId, uid, reason, table) updates.Enqueue(table.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("remoteName"))).ToArray())
+        Dim many As String() = Enumerable.Repeat("Queued Caller", 300).ToArray()
+        Dim written As String = QueueUpdate("Mary Ann") & QueueUpdate("Zoë") & QueueUpdate(many)
+        Assert.True(System.Text.Encoding.UTF8.GetByteCount(QueueUpdate(many)) > 8192)
+
+        Dim port As String = Listener.Serve(False, Listener.Pieces(written, Listener.ByteOffset(written, " Ann") + 1, Listener.ByteOffset(written, "ë") + 1))
+        Assert.True(client.Login(Agent, "Agent-Pass1", "127.0.0.1", port, UserType.CallClient))
+        Assert.True(UI.WaitFor(Function() updates.Count = 3, 5000))
+        Assert.Equal({New String() {"Mary Ann"}, New String() {"Zoë"}, many}, updates.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ADroppedConnectionIsReportedOnce()
+        Dim client As Client = BehindTheLicenceCheck()
+        Dim reasons As New Concurrent.ConcurrentQueue(Of LogoutReason)
+        AddHandler client.UserLoggedOut, Sub(sender, userId, uid, reason) reasons.Enqueue(reason)
+        Assert.True(client.Login(Agent, "Agent-Pass1", "127.0.0.1", Listener.Serve(True), UserType.CallClient))
+        CType(GetType(Client).GetField("_SessionTimer", Hidden).GetValue(client), Timers.Timer).Interval = 300
+        UI.WaitFor(Function() False, 2000)
+        Assert.Equal({LogoutReason.ConnectionDrop}, reasons.ToArray())
     End Sub
 
 End Class
