@@ -171,7 +171,7 @@ Partial Public Class Interop
                                     _remoteNumber = subnode.ChildNodes.Item(i).InnerXml
                                 End If
                                 If subnode.ChildNodes.Item(i).Name = "remoteName" Then
-                                    _RemoteName = subnode.ChildNodes.Item(i).InnerXml
+                                    _RemoteName = subnode.ChildNodes.Item(i).InnerText
                                 End If
                                 If subnode.ChildNodes.Item(i).Name = "remoteCountryCode" Then
                                     _RemoteCountryCode = subnode.ChildNodes.Item(i).InnerXml
@@ -207,7 +207,7 @@ Partial Public Class Interop
                                     _RedirectFromNum = subnode.ChildNodes.Item(i).InnerXml
                                 End If
                                 If subnode.ChildNodes.Item(i).Name = "redirectFromName" Then
-                                    _RedirectFromName = subnode.ChildNodes.Item(i).InnerXml
+                                    _RedirectFromName = subnode.ChildNodes.Item(i).InnerText
                                 End If
                                 If subnode.ChildNodes.Item(i).Name = "redirectToNum" Then
                                     _RedirectToNum = subnode.ChildNodes.Item(i).InnerXml
@@ -507,9 +507,9 @@ Partial Public Class Interop
                                 End If
                             Next
                         Next
-                        ' Success is judged only by an empty message. Any message text, even
-                        ' informational, makes Result False.
-                        If message = "" Then
+                        ' Success needs an empty message and no failure element. Any message
+                        ' text, even informational, makes Result False.
+                        If message = "" AndAlso Not fail Then
                             Result = True
                         End If
                         ' The arguments are userUid, the id child value, the success flag and the

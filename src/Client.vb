@@ -224,6 +224,7 @@ Partial Public Class Interop
             Public Delegate Sub GroupCallCenterGetSupervisorListResponse16EventHandler(ByVal sender As Object, ByVal supervisorTable As DataTable)
             Public Delegate Sub GroupCallCenterOverflowGetResponse17EventHandler(ByVal sender As Object, ByVal action As String, ByVal transferPhoneNumber As String, ByVal overflowAfterTimeout As String, ByVal timeoutSeconds As String, ByVal playAnnouncementBeforeOverflowProcessing As String, ByVal audioMessageSelection As String)
             Public Delegate Sub GroupCallCenterStrandedCallGetResponse17EventHandler(ByVal sender As Object, ByVal action As String, ByVal transferPhoneNumber As String)
+            Public Delegate Sub GroupCallCenterForcedForwardingGetResponse17EventHandler(ByVal sender As Object, ByVal action As String, ByVal transferPhoneNumber As String)
             Public Delegate Sub GroupCallPickupGetInstancResponseEventHandler(ByVal sender As Object, ByVal userTable As DataTable)
             Public Delegate Sub GroupCallPickupGetInstanceListResponseEventHandler(ByVal sender As Object, ByVal names As ArrayList)
             Public Delegate Sub GroupDepartmentGetListRequestResponseEventHandler(ByVal sender As Object, ByVal departments As ArrayList)

@@ -66,17 +66,17 @@ Partial Public Class Interop
                             Case "groupId"
                                 groupId = node.InnerXml
                             Case "lastName"
-                                lastName = node.InnerXml
+                                lastName = node.InnerText
                             Case "firstName"
-                                firstName = node.InnerXml
+                                firstName = node.InnerText
                             Case "callingLineIdLastName"
-                                callingLineIdLastName = node.InnerXml
+                                callingLineIdLastName = node.InnerText
                             Case "callingLineIdFirstName"
-                                callingLineIdFirstName = node.InnerXml
+                                callingLineIdFirstName = node.InnerText
                             Case "hiraganaLastName"
-                                hiraganaLastName = node.InnerXml
+                                hiraganaLastName = node.InnerText
                             Case "hiraganaFirstName"
-                                hiraganaFirstName = node.InnerXml
+                                hiraganaFirstName = node.InnerText
                             Case "phoneNumber"
                                 phoneNumber = node.InnerXml
                             Case "extension"
@@ -97,7 +97,7 @@ Partial Public Class Interop
                                 timeZoneDisplayName = node.InnerXml
                             Case "defaultAlias"
                                 defaultAlias = node.InnerXml
-                            Case "_alias"
+                            Case "alias"
                                 _alias = node.InnerXml
                             Case "accessDeviceEndpoint"
 

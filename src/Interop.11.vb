@@ -91,6 +91,11 @@ Partial Public Class Interop
                                 ' One row is added per agentStatistics element, in document
                                 ' order. The queue totals are kept outside the table.
                                 Dim newRow As DataRow = agentStatistics.NewRow
+                                ' Each agent starts empty, so what it lacks is not taken from the
+                                ' agent before.
+                                firstName = Nothing : lastName = Nothing : available = False
+                                numberOfCallsHandled = Nothing : numberOfCallsUnanswered = Nothing
+                                averageCallSeconds = Nothing : totalTalkSeconds = Nothing : totalStaffedSeconds = Nothing
                                 For Each node As System.Xml.XmlNode In masternode.ChildNodes
                                     Select Case node.Name
                                         Case "agentUserId"
@@ -215,12 +220,11 @@ Partial Public Class Interop
                         sessionRow = SessionDT.NewRow
                         sessionRow("UserName") = susername
                         sessionRow("Password") = spassword
-                        ' Only the first login stores a row. Later logins with another name
-                        ' leave the table unchanged, and that name's challenge then finds no
-                        ' row.
-                        If SessionDT.Rows.Count = 0 Then
-                            SessionDT.Rows.Add(sessionRow)
-                        End If
+                        ' Each login stores its row in place of the user's earlier one, so the
+                        ' challenge hashes the password given last, whatever name it is for.
+                        Dim earlierRow As DataRow = SessionDT.Rows.Find(susername)
+                        If earlierRow IsNot Nothing Then SessionDT.Rows.Remove(earlierRow)
+                        SessionDT.Rows.Add(sessionRow)
                         ' Success raises nothing here. UserLoggedIn comes later from the login
                         ' response handler, after the password challenge.
                         If (ConnectToServer(Server, Port)) Then
@@ -388,7 +392,7 @@ Partial Public Class Interop
                         rows = SessionDT.Select("UserName = '" & userId.Replace("'", "''") & "'")
                         Dim passwd As String
                         ' If no session row matches the challenged user id, rows(0) throws and
-                        ' the Catch drops the challenge, so no login request is sent.
+                        ' the Catch reports it through AppError, so no login request is sent.
                         passwd = CStr(rows(0)("Password"))
                         ' The hashed value and session key are kept on the user's row
                         ' alongside the plain password.
@@ -401,8 +405,9 @@ Partial Public Class Interop
                         SendData(strCmd)
                     End If
                 Catch ex As System.Data.ConstraintException
-
+                    Raise(Me.AppErrorEvent, Me, Username, ex.Message)
                 Catch ex As Exception
+                    Raise(Me.AppErrorEvent, Me, Username, ex.Message)
                 End Try
             End Sub
 #End Region

@@ -169,6 +169,7 @@ Partial Public Class Interop
 
                 Catch ex As Exception
                     Debug.Print(ex.Message)
+                    Raise(AppErrorEvent, Me, "XMLProcessing", ex.Message)
                 End Try
             End Sub
             '*****************************************************************************************************************************

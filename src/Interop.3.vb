@@ -213,9 +213,9 @@ Partial Public Class Interop
                                                 Select Case xmlQueueCallAttributes.Name
                                                     Case "remoteCountryCode" : newRow("remoteCountryCode") = xmlQueueCallAttributes.InnerXml
                                                     Case "remoteNumber" : newRow("remoteNumber") = xmlQueueCallAttributes.InnerXml
-                                                    ' InnerXml keeps markup escaped, so a remote name A
-                                                    ' & B is stored as "A &amp; B".
-                                                    Case "remoteName" : newRow("remoteName") = xmlQueueCallAttributes.InnerXml
+                                                    ' InnerText gives the plain text, so a remote name A
+                                                    ' & B is stored as "A & B".
+                                                    Case "remoteName" : newRow("remoteName") = xmlQueueCallAttributes.InnerText
                                                     Case "timeAdded" : newRow("timeAdded") = xmlQueueCallAttributes.InnerXml
                                                     Case "position" : newRow("position") = xmlQueueCallAttributes.InnerXml
                                                     Case "mandatoryEntrance" : newRow("mandatoryEntrance") = xmlQueueCallAttributes.InnerXml
@@ -239,7 +239,7 @@ Partial Public Class Interop
                     ' userID and userUID are Nothing when no user element is present.
                     Raise(queueUpdateEvent, Me, userID, userUID, updateReason, queueTable)
                 Catch ex As Exception
-
+                    Raise(AppErrorEvent, Me, "QueueUpdate", ex.ToString)
                 End Try
             End Sub
             ''' <summary>

@@ -125,6 +125,8 @@ Partial Public Class Interop
 			Public Event GroupCallCenterOverflowGetResponse17 As GroupCallCenterOverflowGetResponse17EventHandler
 
 			Public Event GroupCallCenterStrandedCallGetResponse17 As GroupCallCenterStrandedCallGetResponse17EventHandler
+
+			Public Event GroupCallCenterForcedForwardingGetResponse17 As GroupCallCenterForcedForwardingGetResponse17EventHandler
 #End Region
 		End Class
 	End Class

@@ -87,11 +87,12 @@ Partial Public Class Interop
                         If XMLBroadsoftDocumentEndLoc > 0 Then
                             'Create variable to store the sub string
                             Dim NewDataSubString As String = XMLBuffer.Substring(0, InStr(XMLBuffer, XMLBroadsoftDocumentEnd) + XMLBroadsoftDocumentEnd.Length - 1)
+                            'Remove this sub string from the buffer first, so a response whose processing
+                            'fails is not read again
+                            XMLBuffer = XMLBuffer.Substring(NewDataSubString.Length)
+
                             'Send to Process the XML if large buffer contains only 1 response
                             ProcessXML(NewDataSubString)
-
-                            'Remove this sub string from the buffer 
-                            XMLBuffer = XMLBuffer.Substring(NewDataSubString.Length)
                         Else
                             Exit While
                         End If

@@ -21,9 +21,9 @@ Partial Public Class Interop
                     For Each node As XmlNode In nodes
                         Select Case node.Name
                             Case "description"
-                                ' InnerXml returns markup, not decoded text, so a description
-                                ' containing an ampersand arrives as "&amp;".
-                                description = node.InnerXml
+                                ' InnerText returns decoded text, so a description containing an
+                                ' ampersand arrives as "&".
+                                description = node.InnerText
                             Case "outboundAlternateNumber"
                                 outboundAlternateNumber = node.InnerXml
                             Case "isActive"

@@ -15,10 +15,10 @@ Partial Public Class Interop
                     For Each node As Xml.XmlNode In nodes
                         Select Case node.Name
                             Case "deviceType"
-                                ' InnerXml keeps markup, so a device type containing & arrives as
-                                ' "&amp;" rather than "&". A reply with no deviceType elements
-                                ' gives an empty list, not Nothing.
-                                deviceTypeList.Add(node.InnerXml)
+                                ' InnerText gives the plain text, so a device type containing &
+                                ' arrives as "&". A reply with no deviceType elements gives an
+                                ' empty list, not Nothing.
+                                deviceTypeList.Add(node.InnerText)
                         End Select
                     Next
                     ' The ...Event field is VB's implicit delegate behind the event declared

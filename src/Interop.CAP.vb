@@ -304,7 +304,8 @@ Partial Public Class Interop
                 For i As Integer = 0 To Content.Length - 1
                     c = Content(i)
 
-                    If AscW(c) = &H9 OrElse AscW(c) = &HA OrElse AscW(c) = &HD OrElse (AscW(c) >= &H20 AndAlso AscW(c) <= &HD7FF) OrElse (AscW(c) >= &HE000 AndAlso AscW(c) <= &HFFFD) OrElse (AscW(c) >= &H10000 AndAlso AscW(c) <= &H10FFFF) Then
+                    ' A character above &HFFFF is a surrogate pair of two Chars: both halves stay.
+                    If AscW(c) = &H9 OrElse AscW(c) = &HA OrElse AscW(c) = &HD OrElse (AscW(c) >= &H20 AndAlso AscW(c) <= &HD7FF) OrElse (AscW(c) >= &HE000 AndAlso AscW(c) <= &HFFFD) OrElse (AscW(c) >= &H10000 AndAlso AscW(c) <= &H10FFFF) OrElse Char.IsSurrogatePair(Content, i) OrElse (i > 0 AndAlso Char.IsSurrogatePair(Content, i - 1)) Then
                         sb.Append(c)
                     End If
                 Next
@@ -492,14 +493,14 @@ Partial Public Class Interop
                             ReadDecoder = System.Text.Encoding.UTF8.GetDecoder()
                             XMLBuffer = ""
                             TCPSock_serverConnected(tcpConn)
-                            ' This wait blocks Login with no timeout until the server sends its
-                            ' first data or the read fails. The callback in doRead may still be
-                            ' running when Login returns.
+                            ' This wait blocks Login until the server sends its first data or the
+                            ' read fails, for at most 10 seconds. The callback in doRead may still
+                            ' be running when Login returns.
                             Dim asyncResult As IAsyncResult = tcpConn.GetStream.BeginRead(byReadBuffer, 0, BYTES_TO_READ, AddressOf doRead, tcpConn)
                             ' Using the AsyncWaitHandle property, WaitHandle.WaitOne can be called to suspend 
                             ' processing explicitly until the operation has completed. Just remember to call 
                             ' EndRead after the handle is signaled.
-                            asyncResult.AsyncWaitHandle.WaitOne()
+                            asyncResult.AsyncWaitHandle.WaitOne(10000)
                             Return True
                         Else
                             Return False

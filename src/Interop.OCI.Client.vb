@@ -365,7 +365,7 @@ Partial Public Class Interop
                         End Select
                     Next
 
-                    Raise(GroupCallCenterStrandedCallGetResponse17Event, New Object() {Me, action, tphone})
+                    Raise(GroupCallCenterForcedForwardingGetResponse17Event, New Object() {Me, action, tphone})
                 Catch ex As Exception
 
                 End Try

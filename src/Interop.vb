@@ -167,7 +167,8 @@ Partial Public Class Interop
                     Next
                     Stream = XMLResp.CAP.CallAction(Username, ActionType.ConfStart, ActionParamName.CallID, "", False, params)
                 End If
-                If SendData(Stream) = True Then
+                ' With more than two calls no request is built, and nothing is sent.
+                If Stream <> "" AndAlso SendData(Stream) = True Then
                     Return True
                 End If
                 Return False
@@ -519,7 +520,9 @@ Partial Public Class Interop
                         SendData(XMLResp.CAP.RegisterRequest(Username, Encryption.encryptpassword(sessionNonce, Password), CStr(Key)))
                     End If
                 Catch varE As ConstraintException
+                    Raise(AppErrorEvent, Me, Username, varE.ToString)
                 Catch ex As Exception
+                    Raise(AppErrorEvent, Me, Username, ex.ToString)
                 End Try
 
             End Sub

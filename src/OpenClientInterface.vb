@@ -68,7 +68,7 @@ Partial Public Class OCI
                             ' The error code is read from the attribute right after type, so this
                             ' relies on the server writing that attribute next. If type is the
                             ' last attribute, the index is out of range and the general handler
-                            ' below ends processing without an event.
+                            ' below reports that instead of the error.
                             Dim _errCode As String = _command.Attributes.Item(_attributecount + 1).Value.ToString
                             Dim _errSummary As String = ""
                             For _cnt = 0 To _command.ChildNodes.Count - 1
@@ -304,11 +304,12 @@ Partial Public Class OCI
                 ' Parse failures reach the user as code "XMLProcessing" with the parser's message.
                 Raise(AppErrorEvent, Me, "XMLProcessing", _XMLException.Message)
             Catch ex As Exception
-                ' Any other exception ends up here and raises no event. That includes a
+                ' Any other exception ends up here and is reported the same way. That includes a
                 ' NullReferenceException from a missing command child, or one thrown inside a
                 ' reply handler.
                 Dim _XMLException As Exception
                 _XMLException = ex
+                Raise(AppErrorEvent, Me, "XMLProcessing", _XMLException.Message)
             End Try
         End Sub
         Private Function RemoveIllegalXMLCharacters(ByVal Content As String) As String
@@ -330,12 +331,14 @@ Partial Public Class OCI
                 Dim c As Char = Content(len)
                 Select Case AscW(c)
                     ' Each Char is one UTF-16 code unit, so AscW yields only 0 to &HFFFF and the
-                    ' &H10000 To &H10FFFF case never matches. Surrogate halves (&HD800-&HDFFF)
-                    ' fall in no case, so any character above &HFFFF, such as an emoji, is dropped
-                    ' whole. Controls &H7F-&H9F lie inside &H20 To &HD7FF and are kept. For
-                    ' example, "A" & ChrW(1) & "B" becomes "AB".
+                    ' &H10000 To &H10FFFF case never matches. A character above &HFFFF, such as an
+                    ' emoji, is a pair of surrogate halves (&HD800-&HDFFF): a half is kept only
+                    ' within such a pair. Controls &H7F-&H9F lie inside &H20 To &HD7FF and are
+                    ' kept. For example, "A" & ChrW(1) & "B" becomes "AB".
                     Case &H9, &HA, &HD, &H20 To &HD7FF, &HE000 To &HFFFD, &H10000 To &H10FFFF
                         sb.Append(c)
+                    Case &HD800 To &HDFFF
+                        If Char.IsSurrogatePair(Content, len) OrElse (len > 0 AndAlso Char.IsSurrogatePair(Content, len - 1)) Then sb.Append(c)
                 End Select
             Next
             Return sb.ToString()

@@ -22,6 +22,7 @@ Public Class frmMain
     Private UniquePasscode As Boolean = False
     Private tt As System.Windows.Forms.ToolTip
     Private resetRun As Boolean = False
+    Private Const ResetAwaited As String = "Awaiting the Server's Answer."
     Private Shared ReadOnly m_rng As New System.Security.Cryptography.RNGCryptoServiceProvider()
 
     Public Sub New(ByVal sid As String, ByVal dom As String, ByVal gid As String, ByVal isEnt As Boolean, ByVal bw As Interop.OCI.Client)
@@ -127,9 +128,9 @@ Public Class frmMain
 
         Dim currentGroupText As String
         currentGroupText = lstGroups.Text
-        ' The group ID is the text before the first hyphen, matching the "id - name" format built
-        ' in GetGroupsThread. This relies on the ID itself holding no hyphen.
-        Dim strings() As String = currentGroupText.Split("-")
+        ' The group ID is the text before the first " - ", matching the "id - name" format built
+        ' in GetGroupsThread, so an ID may itself hold a hyphen.
+        Dim strings() As String = currentGroupText.Split({" - "}, StringSplitOptions.None)
         m_currentGroupID = strings(0).Trim()
         groupID = m_currentGroupID
 
@@ -150,8 +151,8 @@ Public Class frmMain
 
     Private Sub GetUsersWorker(ByVal sender As ProgressForm, ByVal e As System.ComponentModel.DoWorkEventArgs)
         m_UserGetListInGroupRequestInProcess = True
-        ' Waits at most 500 ms for the response, then returns and lets the progress dialog close
-        ' either way.
+        ' Waits until the response has filled the list, at most 500 ms, then returns and lets the
+        ' progress dialog close either way.
         broadworks.UserGetListInGroupRequest(serviceProviderId, m_currentGroupID)
 
         'wait for the event to happen, if it does not happen in 1/2 sec then go on
@@ -184,6 +185,7 @@ Public Class frmMain
         'Can be refactored into Passcode tab
         broadworks.GroupPortalPasscodeRulesGetRequest19(serviceProviderId, groupID)
         Raise(updateStatusEvent, New Object() {Me, userTable.Rows.Count.ToString()})
+        m_autoResetGetUsers.Set()
 
     End Sub
 
@@ -193,6 +195,7 @@ Public Class frmMain
             ListView1.Enabled = False
             status.Text = "Login Not Authorised to View This Group"
         End If
+        SetNextResetResult("Passcode Not Set. " & strReason)
     End Sub
 
     Private Sub frmMain_updateStatus(ByVal sender As Object, ByVal users As String) Handles MyClass.updateStatus
@@ -269,8 +272,10 @@ Public Class frmMain
         For i = minLength To maxLength
             cmbPasscode.DropDownItems.Add(CStr(i))
         Next
-        ' Shows the current selectedLength, which starts at 4.
-        cmbPasscode.Text = selectedLength 'Default to 4
+        ' Shows the current selectedLength, which starts at 4 and is brought within the group's
+        ' range.
+        selectedLength = Math.Max(minLength, Math.Min(maxLength, selectedLength))
+        cmbPasscode.Text = selectedLength
     End Sub
     Private Sub cmbPasscode_DropDownItemClicked(sender As Object, e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmbPasscode.DropDownItemClicked
         selectedLength = CInt(e.ClickedItem.Text)
@@ -278,8 +283,9 @@ Public Class frmMain
     End Sub
     ''' <summary>
     ''' Builds a passcode of distinct digits: a digit already used is drawn again. Only the nine
-    ''' digits 0 to 8 can appear, so this relies on passcodeLength being at most 9, or the retry
-    ''' loop never ends. A length of 4 might give "3071".
+    ''' digits 0 to 8 can appear, so once all nine are used the used set starts again from the
+    ''' last digit: a longer passcode repeats digits, never the one just before. A length of 4
+    ''' might give "3071".
     ''' </summary>
     Private Function GeneratePasscode(passcodeLength As Integer)
         System.Threading.Thread.Sleep(20)
@@ -287,6 +293,7 @@ Public Class frmMain
         Dim currentPosition As New ArrayList
         For i = 1 To passcodeLength 'Note being used as a position here.
             Dim nextPosition As Integer
+            If currentPosition.Count = 9 Then currentPosition.RemoveRange(0, 8)
             nextPosition = NextRandomDigit() 'Random digit between 0 and 8
             If currentPosition.Count > 0 Then
                 Dim retry As Boolean = True
@@ -332,12 +339,28 @@ Public Class frmMain
 
     Private Sub LinkLabel3_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         For Each item As ListViewItem In resetList.Items
+            ' The row shows the server's answer when it arrives; answers come in the order sent.
+            item.SubItems(2).Text = ResetAwaited
             broadworks.UserPortalPasscodeModifyRequest(item.Text, item.SubItems(1).Text)
-            ' The row is marked as set once the request has been sent.
-            item.SubItems(2).Text = "Passcode Set Successfully."
         Next
         ' Export is allowed only after this runs.
         resetRun = True
+    End Sub
+
+    Private Sub broadworks_UserPortalPasscodeModifyRequestResponse(ByVal sender As Object) Handles broadworks.UserPortalPasscodeModifyRequestResponse
+        SetNextResetResult("Passcode Set Successfully.")
+    End Sub
+
+    ''' <summary>
+    ''' Writes the server's answer into the first row still awaiting one.
+    ''' </summary>
+    Private Sub SetNextResetResult(ByVal result As String)
+        For Each item As ListViewItem In resetList.Items
+            If item.SubItems(2).Text = ResetAwaited Then
+                item.SubItems(2).Text = result
+                Exit Sub
+            End If
+        Next
     End Sub
 
     Private Sub tabReset_Enter(sender As Object, e As EventArgs) Handles tabReset.Enter

@@ -59,6 +59,13 @@ Public Class CapClientTests
     End Sub
 
     <Fact>
+    Public Sub ALoginTheServerLeavesUnansweredReturns()
+        Dim client As Client = BehindTheLicenceCheck()
+        Dim login As Threading.Tasks.Task(Of Boolean) = Threading.Tasks.Task.Run(Function() client.Login(Agent, "Agent-Pass1", "127.0.0.1", Listener.Serve(False), UserType.CallClient))
+        Assert.True(login.Wait(20000))
+    End Sub
+
+    <Fact>
     Public Sub AWrongPasswordIsRefused()
         Dim client As Client = BehindTheLicenceCheck()
         Dim errors As New Concurrent.ConcurrentQueue(Of String)
@@ -119,6 +126,18 @@ Public Class CapClientTests
         Assert.True(UI.WaitFor(Function() responses.Count = 5, 5000))
         Assert.Equal({New Object() {True, ""}, New Object() {False, "Call not found: callhalf-none"}}, responses.Skip(3).ToArray())
         Assert.Equal(3, updates)
+    End Sub
+
+    <Fact>
+    Public Sub AnActionThatFailsIsReportedAsFailed()
+        Dim client As Client = BehindTheLicenceCheck()
+        Dim responses As New Concurrent.ConcurrentQueue(Of Object())
+        AddHandler client.CallActionResponse, Sub(sender, uid, userId, success, message) responses.Enqueue({success, message})
+        Dim failed As String = "<?xml version=""1.0"" encoding=""UTF-8""?><BroadsoftDocument protocol=""CAP"" version=""17.0""><command commandType=""callActionResponse""><commandData><user userType=""CallClient"" userUid=""u1""><id>" & Agent &
+            "</id><action actionType=""Dial""><result/></action><failure failureCause=""Number unreachable""/></user></commandData></command></BroadsoftDocument>" & vbCrLf
+        Assert.True(client.Login(Agent, "Agent-Pass1", "127.0.0.1", Listener.Serve(False, Listener.Pieces(failed)), UserType.CallClient))
+        Assert.True(UI.WaitFor(Function() responses.Count = 1, 5000))
+        Assert.Equal(New Object() {False, ""}, responses.Single())
     End Sub
 
     <Fact>

@@ -14,7 +14,7 @@ Public Class MainWindowTests
     Public Sub OpeningListsTheGroupsAndTheFirstGroupsUsers()
         Using main As frmMain = OpenMain()
             Dim groups As ListBox = UI.Field(Of ListBox)(main, "lstGroups")
-            Assert.Equal({"Sales - Sales Team", "Board - Board Room"}, groups.Items.Cast(Of String)().ToArray())
+            Assert.Equal({"Sales - Sales Team", "Board - Board Room", "Help-Desk - Help Desk"}, groups.Items.Cast(Of String)().ToArray())
             Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
             Assert.Equal("alice@velmelix.test", users.Items(0).Text)
             Assert.Equal({"Archer", "Alice", "5550101"}, {users.Items(0).SubItems(1).Text, users.Items(0).SubItems(2).Text, users.Items(0).SubItems(3).Text})
@@ -66,6 +66,18 @@ Public Class MainWindowTests
             Assert.True(UI.WaitFor(Function() lengths.DropDownItems.Count = 3))
             Assert.Equal({"4", "5", "6"}, lengths.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray())
             Assert.Equal("4", lengths.Text)
+
+            ' A group whose ID holds a hyphen, and whose passcodes take 6 to 12 digits.
+            UI.Field(Of ListBox)(main, "lstGroups").SelectedIndex = 2
+            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+            Assert.True(UI.WaitFor(Function() users.Items.Count = 1 AndAlso lengths.DropDownItems.Count = 7))
+            Assert.Equal("henry@velmelix.test", users.Items(0).Text)
+            Assert.Equal("6", lengths.Text)
+            lengths.DropDownItems(6).PerformClick()
+            UI.ClickLink(main, "LinkLabel2")
+            Dim passcode As String = UI.Field(Of Label)(main, "lblPassCode").Text
+            Assert.Matches("^[0-8]{12}$", passcode)
+            Assert.DoesNotMatch("(.)\1", passcode)
         End Using
     End Sub
 
@@ -130,7 +142,24 @@ Public Class MainWindowTests
                 System.Console.SetOut(console)
             End Try
             Assert.Equal(expected, printed.ToString().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToArray())
-            Assert.All(ResetRows(main), Sub(r) Assert.Equal("Passcode Set Successfully.", r(2)))
+            Assert.True(UI.WaitFor(Function() ResetRows(main).All(Function(r) r(2) = "Passcode Set Successfully.")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub APasscodeTheServerRefusesIsShownAsNotSet()
+        Using main As frmMain = OpenWithTwoUsersTicked()
+            UI.ClickLink(main, "LinkLabel2")
+            ' Henry's group takes six digits or more, so the server refuses the shared four-digit code for him.
+            UI.Field(Of ListBox)(main, "lstGroups").SelectedIndex = 2
+            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+            Assert.True(UI.WaitFor(Function() users.Items.Count = 1))
+            users.Items(0).Checked = True
+            UI.Field(Of Button)(main, "Button2").PerformClick()
+            UI.ClickLink(main, "LinkLabel3")
+            Assert.True(UI.WaitFor(Function() ResetRows(main).All(Function(r) r(2).StartsWith("Passcode"))))
+            Assert.Equal({"Passcode Set Successfully.", "Passcode Set Successfully.", "Passcode Not Set. [Error 4905] Passcode does not meet the group's passcode rules"},
+                         ResetRows(main).Select(Function(r) r(2)).ToArray())
         End Using
     End Sub
 
@@ -143,6 +172,7 @@ Public Class MainWindowTests
             Assert.Contains("Please click 'Reset Passcode' to run tool before exporting results.", UI.MessagesShown(click))
 
             UI.ClickLink(main, "LinkLabel3")
+            Assert.True(UI.WaitFor(Function() ResetRows(main).All(Function(r) r(2) = "Passcode Set Successfully.")))
             Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
             Assert.Contains("Results Exported to " & file, UI.MessagesShown(Sub() UI.SaveAs(file, click)))
             Dim rows As String()() = ResetRows(main)

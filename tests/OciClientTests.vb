@@ -25,10 +25,10 @@ Public Class OciClientTests
         Assert.Null(userModify("newPassword"))
 
         modified = False
-        client.UserModifyRequest16("alice@velmelix.test", "New-Pass2", False)
+        client.UserModifyRequest16("alice@velmelix.test", "New&Pass<2", False)
         Await(Function() modified)
         userModify = StandIn.Server.LastCommand("UserModifyRequest16")
-        Assert.Equal("New-Pass2", userModify("newPassword").InnerText)
+        Assert.Equal("New&Pass<2", userModify("newPassword").InnerText)
         Assert.Null(userModify("emailAddress"))
 
         client.UserVoiceMessagingUserModifyVoiceManagementRequest("alice@velmelix.test", True, "Unified Voice and Email Messaging", "", True, False, "", False, "", False, "", False, False, True, True)
@@ -106,6 +106,16 @@ Public Class OciClientTests
         client.UserGetRequest17("alice@velmelix.test")
         Await(Function() got IsNot Nothing)
         Assert.Equal({"Sales", "Archer", "Alice", "desk-101", "alice@velmelix.test"}, {got.GroupId, got.LastName, got.FirstName, got.AccessDeviceEndpointDeviceName, got.EmailAddress})
+
+        Dim userAlias As String = Nothing
+        AddHandler client.UserGetResponse17,
+            Sub(sender, serviceProviderId, groupId, lastName, firstName, callingLineIdLastName, callingLineIdFirstName, hiraganaLastName, hiraganaFirstName, phoneNumber, extension, callingLineIdPhoneNumber,
+                department, departmentFullPath, language, timeZone, timeZoneDisplayName, defaultAlias, [alias], deviceLevel, deviceName, linePort, staticRegistrationCapable, useDomain, trunkAddressing,
+                title, pagerPhoneNumber, mobilePhoneNumber, emailAddress, yahooId, addressLocation, address, countryCode, nationalPrefix, networkClassOfService, officeZoneName, primaryZoneName) userAlias = [alias]
+        client.R17 = False
+        client.UserGetRequest17("alice@velmelix.test")
+        Await(Function() userAlias IsNot Nothing)
+        Assert.Equal("alice.archer@velmelix.test", userAlias)
     End Sub
 
     <Fact>
@@ -133,6 +143,22 @@ Public Class OciClientTests
         client.UserCallCenterGetRequest17("alice@velmelix.test")
         Await(Function() got IsNot Nothing)
         Assert.Equal("Available", got)
+
+        Dim forced As String() = Nothing, stranded As Boolean = False
+        AddHandler client.GroupCallCenterForcedForwardingGetResponse17, Sub(sender, action, number) forced = {action, number}
+        AddHandler client.GroupCallCenterStrandedCallGetResponse17, Sub(sender, action, number) stranded = True
+        client.GroupCallCenterForcedForwardingGetRequest17("callcentre@velmelix.test")
+        Await(Function() forced IsNot Nothing)
+        Assert.Equal({"TRANSFER", "5550150"}, forced)
+        Assert.False(stranded)
+
+        ' The second agent carries no names, availability or statistics of its own.
+        Dim agents As DataTable = Nothing
+        AddHandler client.GroupCallCenterGetInstanceStatisticsResponse14sp9, Sub(sender, overflows, answered, abandoned, transferred, timedOut, talking, staffed, waitSeconds, abandonmentSeconds, table) agents = table
+        client.GroupCallCenterGetInstanceStatisticsRequest14sp9("callcentre@velmelix.test", "", "")
+        Await(Function() agents IsNot Nothing)
+        Assert.Equal(New Object() {"alice@velmelix.test", "Alice", "Archer", "True", "7"}, agents.Rows(0).ItemArray.Take(5).ToArray())
+        Assert.Equal(New Object() {"bob@velmelix.test", DBNull.Value, DBNull.Value, "False", DBNull.Value}, agents.Rows(1).ItemArray.Take(5).ToArray())
     End Sub
 
     <Fact>
@@ -171,6 +197,37 @@ Public Class OciConnectionTests
         Assert.True(UI.WaitFor(Function() users IsNot Nothing, 5000))
         Assert.Equal(2, resets)
         Assert.Equal("Søren", users.Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub AReplyWhoseHandlingFailsHoldsUpNoLaterReply()
+        Dim users As DataTable = Nothing
+        AddHandler client.AppError, Sub(sender, type, reason) Throw New InvalidOperationException(reason)
+        AddHandler client.UserGetListInGroupResponse, Sub(sender, table) users = table
+        Dim written As String = "<BroadsoftDocument protocol=""OCI""><command></BroadsoftDocument>" & vbCrLf & Reply("UserGetListInGroupRequest", "UserGetListInGroupResponse", "<userTable><colHeading>First Name</colHeading><row><col>Søren</col></row></userTable>")
+
+        Assert.True(client.ConnectToServer("127.0.0.1", Listener.Serve(False, Listener.Pieces(written, Listener.ByteOffset(written, "<?xml")))))
+        Assert.True(UI.WaitFor(Function() users IsNot Nothing, 5000))
+    End Sub
+
+    <Fact>
+    Public Sub ALoginAfterARefusedOneTakesTheNewPassword()
+        Dim hidden As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        GetType(Interop.OCI.Client).GetField("Licensed", hidden).SetValue(client, True)
+        Dim session As New DataTable("SessionDT")
+        For Each name As String In {"UserName", "UserType", "Password", "UID", "EncryptPass", "SessionKey", "ClientLicense"}
+            session.Columns.Add(name)
+        Next
+        GetType(Interop.OCI.Client).GetField("SessionDT", hidden).SetValue(client, session)
+        Dim errors As New Concurrent.ConcurrentQueue(Of String), loggedIn As Boolean = False
+        AddHandler client.AppError, Sub(sender, type, reason) errors.Enqueue(reason)
+        AddHandler client.UserLoggedIn, Sub(sender, sessionId, loginType, locale, encoding, groupId, serviceProviderId, isEnterprise, passwordExpiryDays, userDomain) loggedIn = True
+
+        client.Login("admin@velmelix.test", "Wrong-Pass", "127.0.0.1", CStr(StandIn.Server.OciPort))
+        Assert.True(UI.WaitFor(Function() errors.Count = 1, 5000))
+        client.Login("admin@velmelix.test", "Admin-Pass1", "127.0.0.1", CStr(StandIn.Server.OciPort))
+        Assert.True(UI.WaitFor(Function() loggedIn, 5000))
+        Assert.Equal({"[Error 4962] Invalid password"}, errors.ToArray())
     End Sub
 
     <Fact>
