@@ -41,7 +41,7 @@ Partial Public Class Interop
                     Dim i As Integer
                     i = 0
                     Dim commands, userRoot, callRoot, callcenterRoot As XmlNodeList
-                    Dim userID, userType2, userUID1, CallcenterID, protocolCallID, extTrackingID As String
+                    Dim userID, userTypeName, userUID, CallcenterID, protocolCallID, extTrackingID As String
                     Dim _CallID As Integer
                     Dim _State As CAP.CallState
                     Dim _appearance, _Personality, _RemoteName, _remoteNumber, _LinePort As String
@@ -49,8 +49,8 @@ Partial Public Class Interop
                     ' rather than Nothing. That keeps the Replace calls and DataRow assignments
                     ' from throwing.
                     userID = ""
-                    userUID1 = ""
-                    userType2 = ""
+                    userUID = ""
+                    userTypeName = ""
                     extTrackingID = ""
                     protocolCallID = ""
                     CallcenterID = ""
@@ -113,13 +113,13 @@ Partial Public Class Interop
 
                         For i = 0 To subnode.Attributes.Count - 1
                             If subnode.Attributes.Item(i).Name = "userType" Then
-                                userType2 = subnode.Attributes.Item(i).InnerXml
+                                userTypeName = subnode.Attributes.Item(i).InnerXml
                             End If
                         Next
 
                         For i = 0 To subnode.Attributes.Count - 1
                             If subnode.Attributes.Item(i).Name = "userUid" Then
-                                userUID1 = subnode.Attributes.Item(i).InnerXml
+                                userUID = subnode.Attributes.Item(i).InnerXml
                             End If
                         Next
                     Next
@@ -156,7 +156,7 @@ Partial Public Class Interop
 
                     ' Only CallClient users update the tables and raise CallUpdate. Other user
                     ' types are ignored after any failures have been reported.
-                    If userType2 = "CallClient" Then
+                    If userTypeName = "CallClient" Then
                         For Each subnode As XmlNode In callRoot
                             For i = 0 To subnode.ChildNodes.Count - 1
                                 If subnode.ChildNodes.Item(i).Name = "state" Then
@@ -227,15 +227,15 @@ Partial Public Class Interop
                                 ' The recall type is matched on exact, case-sensitive text. Any
                                 ' other value leaves the enum at its default zero member.
                                 If subnode.ChildNodes.Item(i).Name = "recallType" Then
-                                    Dim _RecallType1 As String
-                                    _RecallType1 = subnode.ChildNodes.Item(i).InnerXml
-                                    If _RecallType1 = "BCO" Then
+                                    Dim recallTypeText As String
+                                    recallTypeText = subnode.ChildNodes.Item(i).InnerXml
+                                    If recallTypeText = "BCO" Then
                                         _RecallType = CAP.RecallType.bco
-                                    ElseIf _RecallType1 = "Transfer" Then
+                                    ElseIf recallTypeText = "Transfer" Then
                                         _RecallType = CAP.RecallType.transfer
-                                    ElseIf _RecallType1 = "CallPark" Then
+                                    ElseIf recallTypeText = "CallPark" Then
                                         _RecallType = CAP.RecallType.callpark
-                                    ElseIf _RecallType1 = "AHR" Then
+                                    ElseIf recallTypeText = "AHR" Then
                                         _RecallType = CAP.RecallType.ahr
                                     End If
                                 End If
@@ -315,13 +315,13 @@ Partial Public Class Interop
                             new_row("LongestWaitTime") = _longestWaitTime
 
                             ActiveCalls.Rows.Add(new_row)
-                            Dim row2 As DataRow()
-                            row2 = ActiveCalls.Select("CallID = '" & protocolCallID.Replace("'", "''") & "'")
+                            Dim addedRow As DataRow()
+                            addedRow = ActiveCalls.Select("CallID = '" & protocolCallID.Replace("'", "''") & "'")
                             ' RecordID is never set in this method, so the ActiveCalls column has
                             ' to fill it in when the row is added. The row is read back by CallID
                             ' to get that value. If it is null, the Integer conversion throws and
                             ' the update ends in AppError.
-                            _CallID = row2(0).Item("RecordID")
+                            _CallID = addedRow(0).Item("RecordID")
                             ActiveCalls.AcceptChanges()
                         Else
                             ' The RecordID of an existing call is kept. extTrackingID is not
@@ -378,7 +378,7 @@ Partial Public Class Interop
                         Raise(CallUpdateEvent,
                               Me,
                               _CallID,
-                              userUID1,
+                              userUID,
                               userID,
                               protocolCallID,
                               extTrackingID,
@@ -431,14 +431,13 @@ Partial Public Class Interop
                     Dim commands, userRoot, resultRoot, failroot, actionRoot As XmlNodeList
                     ' Only the last action element's actionType is kept.
                     actionRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/action")
-                    Dim userType2, userUID, userUID1, CallID, ClientUID, actionType As String
-                    Dim _CallID As String
+                    Dim userTypeName, userUID, CallID, actionType As String
                     Dim message As String
                     message = ""
 
                     actionType = ""
-                    userUID1 = ""
-                    userType2 = ""
+                    userUID = ""
+                    userTypeName = ""
                     CallID = ""
                     Dim fail As Boolean = False
 
@@ -461,12 +460,12 @@ Partial Public Class Interop
                     For Each subnode As XmlNode In userRoot
                         For i = 0 To subnode.Attributes.Count - 1
                             If subnode.Attributes.Item(i).Name = "userType" Then
-                                userType2 = subnode.Attributes.Item(i).InnerXml
+                                userTypeName = subnode.Attributes.Item(i).InnerXml
                             End If
                         Next
                         For i = 0 To subnode.Attributes.Count - 1
                             If subnode.Attributes.Item(i).Name = "userUid" Then
-                                userUID1 = subnode.Attributes.Item(i).InnerXml
+                                userUID = subnode.Attributes.Item(i).InnerXml
                             End If
                         Next
                         For i = 0 To subnode.ChildNodes.Count - 1
@@ -491,12 +490,7 @@ Partial Public Class Interop
                     Next
 
                     ' Only CallClient users raise CallActionResponse.
-                    If userType2 = "CallClient" Then
-                        _CallID = userUID1
-                        userUID = CallID
-                        ClientUID = ""
-                        Dim result1 As String
-                        result1 = ""
+                    If userTypeName = "CallClient" Then
 
                         ' When several result elements carry a message, the last one read is kept.
                         resultRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/action/result")
@@ -514,7 +508,7 @@ Partial Public Class Interop
                         End If
                         ' The arguments are userUid, the id child value, the success flag and the
                         ' message text.
-                        Raise(CallActionResponseEvent, Me, userUID1, CallID, Result, message)
+                        Raise(CallActionResponseEvent, Me, userUID, CallID, Result, message)
                     End If
                 Catch ex As Exception
                     ' Unlike the call update handler, the error source here is the stored

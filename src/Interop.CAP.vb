@@ -405,7 +405,7 @@ Partial Public Class Interop
 
                 Dim _ip As String = ip
                 ' The port string is converted implicitly, so a non-numeric value throws
-                ' InvalidCastException. d reports that through ConnectionExceptionMessage.
+                ' InvalidCastException. ConnectToServer reports that through ConnectionExceptionMessage.
                 Dim _port As Integer = port
                 Dim _socket As New System.Net.Sockets.TcpClient()
 
@@ -419,7 +419,7 @@ Partial Public Class Interop
                     End If
                 Else
                     ' On timeout the pending socket is closed. The caller receives
-                    ' TimeoutException; d passes a timeout of 10000 ms, which is 10 seconds.
+                    ' TimeoutException; ConnectToServer passes a timeout of 10000 ms, which is 10 seconds.
                     _socket.Close()
                     Throw New TimeoutException("TimeOut Exception")
                 End If
@@ -453,7 +453,7 @@ Partial Public Class Interop
                     sessionRow("Password") = sPassword
                     SessionDT.Rows.Add(sessionRow)
                     ' The heartbeat timer starts only after the connection succeeds.
-                    If d(Server, Port) = True Then
+                    If ConnectToServer(Server, Port) = True Then
                         ' 300000 ms is 5 minutes.
                         dInterval = 300000 '5 minutes
                         SessionTimer.Interval = dInterval
@@ -471,7 +471,7 @@ Partial Public Class Interop
                 End If
             End Function
 
-            Public Function d(ByVal hostname As String, ByVal port As String) As Boolean
+            Public Function ConnectToServer(ByVal hostname As String, ByVal port As String) As Boolean
                 Try
                     ConnectionExceptionMessage = ""
                     Dim ip As IPAddress = Nothing
