@@ -16,24 +16,24 @@ Partial Public Class Interop
                         For x = 0 To node.ChildNodes.Count - 1
                             ' Only direct children named colHeading or row are used. Anything else
                             ' is skipped.
-                            Dim node2 = node.ChildNodes.Item(x)
-                            Select Case node2.Name
+                            Dim childNode = node.ChildNodes.Item(x)
+                            Select Case childNode.Name
                                 Case "colHeading"
                                     With huntGroupTable.Columns
                                         ' Columns come only from colHeading elements seen so far.
                                         ' A row therefore needs its headings to come first in the
                                         ' reply, or its cells have no column to land in.
-                                        .Add(node2.InnerXml)
+                                        .Add(childNode.InnerXml)
                                     End With
                                 Case "row"
                                     Dim newRow As DataRow
                                     newRow = huntGroupTable.NewRow()
-                                    For y = 0 To node2.ChildNodes.Count - 1
+                                    For y = 0 To childNode.ChildNodes.Count - 1
                                         ' Cells are filled by position. A row with more cells than
                                         ' the headings before it throws, and the whole table is
                                         ' then lost without the event. With three headings and
                                         ' four cells, cell index 3 fails.
-                                        newRow(y) = node2.ChildNodes.Item(y).InnerXml
+                                        newRow(y) = childNode.ChildNodes.Item(y).InnerXml
                                     Next
 
                                     huntGroupTable.Rows.Add(newRow)
@@ -124,21 +124,21 @@ Partial Public Class Interop
                             ' agentUserTable.
                             Case "agentUserTable"
 
-                                For Each node2 As XmlNode In node.ChildNodes
-                                    If node2.Name = "colHeading" Then
+                                For Each childNode As XmlNode In node.ChildNodes
+                                    If childNode.Name = "colHeading" Then
                                         With agentTable.Columns
                                             ' Same rule as the other tables: headings must come
                                             ' before rows. A repeated heading name throws
                                             ' DuplicateNameException and drops the reply.
-                                            .Add(node2.InnerXml)
+                                            .Add(childNode.InnerXml)
                                         End With
                                     End If
-                                    If node2.Name = "row" Then
+                                    If childNode.Name = "row" Then
                                         Dim newRow As DataRow = agentTable.NewRow()
-                                        For x = 0 To node2.ChildNodes.Count - 1
+                                        For x = 0 To childNode.ChildNodes.Count - 1
                                             ' Cells map to agent columns by position only. Extra
                                             ' cells throw, and missing trailing cells stay DBNull.
-                                            newRow(x) = node2.ChildNodes.Item(x).InnerXml
+                                            newRow(x) = childNode.ChildNodes.Item(x).InnerXml
                                         Next
 
                                         agentTable.Rows.Add(newRow)
@@ -223,17 +223,17 @@ Partial Public Class Interop
                     Dim userTable As New DataTable("userTable")
                     For Each node As XmlNode In nodes
                         For x = 0 To node.ChildNodes.Count - 1
-                            Dim node2 = node.ChildNodes.Item(x)
-                            Select Case node2.Name
+                            Dim childNode = node.ChildNodes.Item(x)
+                            Select Case childNode.Name
                                 Case "colHeading"
                                     With userTable.Columns
-                                        .Add(node2.InnerXml)
+                                        .Add(childNode.InnerXml)
                                     End With
                                 Case "row"
                                     Dim newRow As DataRow
                                     newRow = userTable.NewRow()
-                                    For y = 0 To node2.ChildNodes.Count - 1
-                                        newRow(y) = node2.ChildNodes.Item(y).InnerXml
+                                    For y = 0 To childNode.ChildNodes.Count - 1
+                                        newRow(y) = childNode.ChildNodes.Item(y).InnerXml
                                     Next
 
                                     userTable.Rows.Add(newRow)
@@ -270,17 +270,17 @@ Partial Public Class Interop
                     Dim instantGroupCallTable As New DataTable("instantGroupCallTable")
                     For Each node As XmlNode In nodes
                         For x = 0 To node.ChildNodes.Count - 1
-                            Dim node2 = node.ChildNodes.Item(x)
-                            Select Case node2.Name
+                            Dim childNode = node.ChildNodes.Item(x)
+                            Select Case childNode.Name
                                 Case "colHeading"
                                     With instantGroupCallTable.Columns
-                                        .Add(node2.InnerXml)
+                                        .Add(childNode.InnerXml)
                                     End With
                                 Case "row"
                                     Dim newRow As DataRow
                                     newRow = instantGroupCallTable.NewRow()
-                                    For y = 0 To node2.ChildNodes.Count - 1
-                                        newRow(y) = node2.ChildNodes.Item(y).InnerXml
+                                    For y = 0 To childNode.ChildNodes.Count - 1
+                                        newRow(y) = childNode.ChildNodes.Item(y).InnerXml
                                     Next
 
                                     instantGroupCallTable.Rows.Add(newRow)
@@ -436,12 +436,12 @@ Partial Public Class Interop
                                     endTimeMinute = value.InnerXml
                                 End If
                             Case "recurrence"
-                                Dim nestnode2 = node.FirstChild
+                                Dim recurrenceNode = node.FirstChild
                                 ' The recurrence kind is the element name of the first child, for
                                 ' example "recurWeekly". A recurrence element with no child makes
                                 ' FirstChild Nothing, and the reply is dropped.
-                                recurrence = nestnode2.Name
-                                Select Case nestnode2.Name
+                                recurrence = recurrenceNode.Name
+                                Select Case recurrenceNode.Name
                                     ' Only the weekly pattern is unpacked. For all other kinds,
                                     ' recurrence names the kind and weeklyValuesList stays empty.
                                     Case "recurDaily"
@@ -451,7 +451,7 @@ Partial Public Class Interop
                                         ' index 0 as recurInterval and 1 to 7 as sunday to
                                         ' saturday depends on that order. A day the reply leaves
                                         ' out shifts the later entries forward.
-                                        For Each nestnode As XmlNode In nestnode2
+                                        For Each nestnode As XmlNode In recurrenceNode
                                             Select Case nestnode.Name
                                                 Case "recurInterval"
                                                     ' InnerText is used here, so entities are decoded.

@@ -191,8 +191,6 @@ Partial Public Class Interop
             ''' Boolean is returned as Object.
             ''' </summary>
             Public Function UserCallForwardingNotReachableGetRequest()
-                Dim CMDS As New ArrayList()
-
                 Dim StrCmd As String = XMLResp.OCI.UserCallForwardingNotReachableGetRequest(Username, xmlns)
 
                 If SendData(StrCmd) Then
@@ -208,8 +206,6 @@ Partial Public Class Interop
             ''' CStr before the request is built.
             ''' </summary>
             Public Function UserCallForwardingNotReachableGetRequest(ByVal _Username)
-                Dim CMDS As New ArrayList()
-
                 Dim StrCmd As String = XMLResp.OCI.UserCallForwardingNotReachableGetRequest(CStr(_Username), xmlns)
 
                 If SendData(StrCmd) Then
@@ -282,8 +278,6 @@ Partial Public Class Interop
             ''' unchecked.
             ''' </summary>
             Public Function UserVoiceMessagingUserModifyGreetingRequest16(ByVal userid As String, ByVal noAnswerNumberOfRings As Integer)
-                Dim CMDS As New ArrayList()
-
                 Dim StrCmd As String = XMLResp.OCI.UserVoiceMessagingUserModifyGreetingRequest16(userid, xmlns, noAnswerNumberOfRings)
 
                 If SendData(StrCmd) Then
@@ -334,17 +328,17 @@ Partial Public Class Interop
                     For Each xmlNode As XmlNode In nodes
                         Dim coIndex As Integer
                         For coIndex = 0 To xmlNode.ChildNodes.Count - 1
-                            Dim xmlNode1 As XmlNode = xmlNode.ChildNodes.Item(coIndex)
+                            Dim childNode As XmlNode = xmlNode.ChildNodes.Item(coIndex)
                             ' Two headings with the same text make Columns.Add throw a
                             ' duplicate-name error, and the catch then drops the whole reply.
-                            If xmlNode1.Name = "colHeading" Then
+                            If childNode.Name = "colHeading" Then
                                 With dtUserTable.Columns
-                                    .Add(xmlNode1.InnerXml)
+                                    .Add(childNode.InnerXml)
                                 End With
                             End If
                             ' Cells are placed by position, not by heading name. So every
                             ' colHeading must come before the rows, and cell N goes into column N.
-                            If xmlNode1.Name = "row" Then
+                            If childNode.Name = "row" Then
 
                                 Dim drUserRow As DataRow = dtUserTable.NewRow()
 
@@ -352,8 +346,8 @@ Partial Public Class Interop
                                 ' A row with more cells than there are columns throws and loses
                                 ' the whole table. A row with fewer cells leaves the trailing
                                 ' columns as DBNull.
-                                For rowIndex = 0 To xmlNode1.ChildNodes.Count - 1
-                                    drUserRow(rowIndex) = xmlNode1.ChildNodes.Item(rowIndex).InnerXml
+                                For rowIndex = 0 To childNode.ChildNodes.Count - 1
+                                    drUserRow(rowIndex) = childNode.ChildNodes.Item(rowIndex).InnerXml
 
                                 Next
 
@@ -388,21 +382,21 @@ Partial Public Class Interop
                     For Each xmlNode As XmlNode In nodes
                         Dim coIndex As Integer
                         For coIndex = 0 To xmlNode.ChildNodes.Count - 1
-                            Dim xmlNode1 As XmlNode = xmlNode.ChildNodes.Item(coIndex)
+                            Dim childNode As XmlNode = xmlNode.ChildNodes.Item(coIndex)
                             'ei colheading bagian header kolom dari table
-                            If xmlNode1.Name = "colHeading" Then
+                            If childNode.Name = "colHeading" Then
                                 With dtStatisticsTable.Columns
-                                    .Add(xmlNode1.InnerXml)
+                                    .Add(childNode.InnerXml)
                                 End With
                             End If
                             ' row bagian isi dari table nya
-                            If xmlNode1.Name = "row" Then
+                            If childNode.Name = "row" Then
 
                                 Dim drReportRow As DataRow = dtStatisticsTable.NewRow()
 
                                 Dim rowIndex As Integer
-                                For rowIndex = 0 To xmlNode1.ChildNodes.Count - 1
-                                    drReportRow(rowIndex) = xmlNode1.ChildNodes.Item(rowIndex).InnerXml
+                                For rowIndex = 0 To childNode.ChildNodes.Count - 1
+                                    drReportRow(rowIndex) = childNode.ChildNodes.Item(rowIndex).InnerXml
 
                                 Next
 
@@ -439,21 +433,21 @@ Partial Public Class Interop
                     For Each xmlNode As XmlNode In nodes
                         Dim coIndex As Integer
                         For coIndex = 0 To xmlNode.ChildNodes.Count - 1
-                            Dim xmlNode1 As XmlNode = xmlNode.ChildNodes.Item(coIndex)
+                            Dim childNode As XmlNode = xmlNode.ChildNodes.Item(coIndex)
                             'ei colheading bagian header kolom dari table
-                            If xmlNode1.Name = "colHeading" Then
+                            If childNode.Name = "colHeading" Then
                                 With dtStatisticsTable.Columns
-                                    .Add(xmlNode1.InnerXml)
+                                    .Add(childNode.InnerXml)
                                 End With
                             End If
                             ' row bagian isi dari table nya
-                            If xmlNode1.Name = "row" Then
+                            If childNode.Name = "row" Then
 
                                 Dim drReportRow As DataRow = dtStatisticsTable.NewRow()
 
                                 Dim rowIndex As Integer
-                                For rowIndex = 0 To xmlNode1.ChildNodes.Count - 1
-                                    drReportRow(rowIndex) = xmlNode1.ChildNodes.Item(rowIndex).InnerXml
+                                For rowIndex = 0 To childNode.ChildNodes.Count - 1
+                                    drReportRow(rowIndex) = childNode.ChildNodes.Item(rowIndex).InnerXml
 
                                 Next
 
@@ -508,21 +502,21 @@ Partial Public Class Interop
                     For Each xmlNode As XmlNode In nodes
                         Dim coIndex As Integer
                         For coIndex = 0 To xmlNode.ChildNodes.Count - 1
-                            Dim xmlNode1 As XmlNode = xmlNode.ChildNodes.Item(coIndex)
+                            Dim childNode As XmlNode = xmlNode.ChildNodes.Item(coIndex)
                             'ei colheading bagian header kolom dari table
-                            If xmlNode1.Name = "colHeading" Then
+                            If childNode.Name = "colHeading" Then
                                 With dtStatisticsTable.Columns
-                                    .Add(xmlNode1.InnerXml)
+                                    .Add(childNode.InnerXml)
                                 End With
                             End If
                             ' row bagian isi dari table nya
-                            If xmlNode1.Name = "row" Then
+                            If childNode.Name = "row" Then
 
                                 Dim drReportRow As DataRow = dtStatisticsTable.NewRow()
 
                                 Dim rowIndex As Integer
-                                For rowIndex = 0 To xmlNode1.ChildNodes.Count - 1
-                                    drReportRow(rowIndex) = xmlNode1.ChildNodes.Item(rowIndex).InnerXml
+                                For rowIndex = 0 To childNode.ChildNodes.Count - 1
+                                    drReportRow(rowIndex) = childNode.ChildNodes.Item(rowIndex).InnerXml
 
                                 Next
 

@@ -289,8 +289,6 @@ Partial Public Class Interop
             ''' Object, so callers receive a boxed Boolean.
             ''' </summary>
             Public Function UserExternalCallingLineIDDeliveryGetRequest()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserExternalCallingLineIDDeliveryGetRequest(Username, xmlns)
 
 
@@ -307,8 +305,6 @@ Partial Public Class Interop
             '* Submit a request to modify the External Calling Line ID Delivery Settings.
             '****************************************************************************
             Public Function UserExternalCallingLineIDDeliveryModifyRequest(ByVal isActive As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserExternalCallingLineIDDeliveryModifyRequest(Username, xmlns, isActive)
 
 
@@ -350,8 +346,6 @@ Partial Public Class Interop
             ''' returned by this function.
             ''' </summary>
             Public Function UserInternalCallingLineIDDeliveryGetRequest()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserInternalCallingLineIDDeliveryGetRequest(Username, xmlns)
 
 
@@ -368,8 +362,6 @@ Partial Public Class Interop
             '* Submit a request to modify the Internal Calling Line ID Delivery Settings.
             '****************************************************************************
             Public Function UserInternalCallingLineIDDeliveryModifyRequest(ByVal isActive As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserInternalCallingLineIDDeliveryModifyRequest(Username, xmlns, isActive)
 
 
@@ -415,8 +407,6 @@ Partial Public Class Interop
             ''' by this function.
             ''' </summary>
             Public Function UserSimultaneousRingPersonalGetRequest17()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserSimultaneousRingPersonalGetRequest17(Username, xmlns)
 
 
@@ -434,8 +424,6 @@ Partial Public Class Interop
             '* Replaced by: UserSimultaneousRingPersonalModifyRequest18sp2
             '****************************************************************************
             Public Function UserSimultaneousRingPersonalModifyRequest17(ByVal isActive As Boolean, ByVal doNotRingIfOnCall As Boolean, ByVal numbers As DataTable)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserSimultaneousRingPersonalModifyRequest17(Username, xmlns, isActive, doNotRingIfOnCall, numbers)
 
 
@@ -452,8 +440,6 @@ Partial Public Class Interop
             ''' comes from the field.
             ''' </summary>
             Public Function UserSimultaneousRingPersonalModifyRequest17(ByVal _Username As String, ByVal isActive As Boolean, ByVal doNotRingIfOnCall As Boolean, ByVal numbers As DataTable)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserSimultaneousRingPersonalModifyRequest17(_Username, xmlns, isActive, doNotRingIfOnCall, numbers)
 
 
@@ -471,8 +457,6 @@ Partial Public Class Interop
             '* Personal numbers.
             '****************************************************************************
             Public Function UserSimultaneousRingPersonalDeletePhoneNumberRequest(ByVal numbers_deleted As ArrayList)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserSimultaneousRingPersonalDeletePhoneNumberRequest(Username, xmlns, numbers_deleted)
 
 
@@ -554,8 +538,6 @@ Partial Public Class Interop
             '****************************************************************************
 
             Public Function UserAutomaticCallbackGetRequest()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserAutomaticCallbackGetRequest(Username, xmlns)
 
 
@@ -572,8 +554,6 @@ Partial Public Class Interop
             '* Submit a request to modify the Automatic Callback Settings.
             '****************************************************************************
             Public Function UserAutomaticCallbackModifyRequest(ByVal isActive As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserAutomaticCallbackModifyRequest(Username, xmlns, isActive)
 
 
@@ -610,8 +590,6 @@ Partial Public Class Interop
             '****************************************************************************
 
             Public Function UserCallingLineIDDeliveryBlockingGetRequest()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserCallingLineIDDeliveryBlockingGetRequest(Username, xmlns)
 
 
@@ -628,8 +606,6 @@ Partial Public Class Interop
             ''' comes from the field.
             ''' </summary>
             Public Function UserCallingLineIDDeliveryBlockingGetRequest(ByVal _Username As String)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserCallingLineIDDeliveryBlockingGetRequest(_Username, xmlns)
 
 
@@ -647,8 +623,6 @@ Partial Public Class Interop
             '****************************************************************************
 
             Public Function UserCallingLineIDDeliveryBlockingModifyRequest(ByVal isActive As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserCallingLineIDDeliveryBlockingModifyRequest(Username, xmlns, isActive)
 
 
@@ -665,8 +639,6 @@ Partial Public Class Interop
             ''' comes from the field.
             ''' </summary>
             Public Function UserCallingLineIDDeliveryBlockingModifyRequest(ByVal _Username As String, ByVal isActive As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserCallingLineIDDeliveryBlockingModifyRequest(_Username, xmlns, isActive)
 
 
@@ -714,8 +686,6 @@ Partial Public Class Interop
             '****************************************************************************
 
             Public Function UserBroadWorksAnywhereGetRequest()
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserBroadWorksAnywhereGetRequest(Username, xmlns)
 
 
@@ -732,8 +702,6 @@ Partial Public Class Interop
             '*Submit a request to update the BroadWorks Anywhere configuration settings.
             '****************************************************************************
             Public Function UserBroadWorksAnywhereModifyRequest(ByVal alertAllLocationsForClickToDialCalls As Boolean)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserBroadWorksAnywhereModifyRequest(Username, xmlns, alertAllLocationsForClickToDialCalls)
 
 
@@ -819,8 +787,6 @@ Partial Public Class Interop
             '*Submit a request to get a BroadWorks Anywhere phone number parameters.
             '****************************************************************************
             Public Function UserBroadWorksAnywhereGetPhoneNumberRequest(ByVal phoneNumber As String)
-                Dim cmdParams As New ArrayList()
-
                 Dim FullRequest As String = XMLResp.OCI.UserBroadWorksAnywhereGetPhoneNumberRequest(Username, xmlns, phoneNumber)
 
 
@@ -844,7 +810,6 @@ Partial Public Class Interop
                                                                     ByVal broadworksCallControl As Boolean, _
                                                                     ByVal useDiversionInhibitor As Boolean, _
                                                                     ByVal answerConfirmationRequired As Boolean)
-                Dim cmdParams As New ArrayList()
 
                 ' Arguments pass by position. phoneNumber and newPhoneNumber are both strings, and
                 ' the four flags are all Booleans, so swapping two of them would still compile and

@@ -62,7 +62,6 @@ Partial Public Class Interop
             ''' server is handled separately by the Client_ response handlers.
             ''' </summary>
             Function UserBroadWorksAnywhereDeletePhoneNumberRequest(ByVal phoneNumber As String)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserBroadWorksAnywhereDeletePhoneNumberRequest(Username, xmlns, phoneNumber)
                 If SendData(request) Then
                     Return True
@@ -74,7 +73,6 @@ Partial Public Class Interop
             ''' Adds the number for the user held in the Username field.
             ''' </summary>
             Function UserBroadWorksAnywhereAddPhoneNumberRequest(ByVal phoneNumber As String, ByVal description As String, ByVal isActive As Boolean, ByVal outboundAlternateNumber As String, ByVal broadworksCallControl As Boolean, ByVal useDiversionInhibitor As Boolean, ByVal answerConfirmationRequired As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserBroadWorksAnywhereAddPhoneNumberRequest(Username, xmlns, phoneNumber, description, isActive, outboundAlternateNumber, broadworksCallControl, useDiversionInhibitor, answerConfirmationRequired)
                 If SendData(request) Then
                     Return True
@@ -86,7 +84,6 @@ Partial Public Class Interop
             ''' Same request for the user named by _Username. The Username field is left unchanged.
             ''' </summary>
             Function UserBroadWorksAnywhereAddPhoneNumberRequest(ByVal _Username As String, ByVal phoneNumber As String, ByVal description As String, ByVal isActive As Boolean, ByVal outboundAlternateNumber As String, ByVal broadworksCallControl As Boolean, ByVal useDiversionInhibitor As Boolean, ByVal answerConfirmationRequired As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserBroadWorksAnywhereAddPhoneNumberRequest(_Username, xmlns, phoneNumber, description, isActive, outboundAlternateNumber, broadworksCallControl, useDiversionInhibitor, answerConfirmationRequired)
                 If SendData(request) Then
                     Return True
@@ -100,7 +97,6 @@ Partial Public Class Interop
             ''' UserCallWaitingGetResponse17sp4.
             ''' </summary>
             Function UserCallWaitingGetRequest17sp4()
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserCallWaitingGetRequest17sp4(Username, xmlns)
                 If SendData(request) Then
                     Return True
@@ -112,7 +108,6 @@ Partial Public Class Interop
             ''' Same read for the user named by _Username, without touching the Username field.
             ''' </summary>
             Function UserCallWaitingGetRequest17sp4(ByVal _Username As String)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserCallWaitingGetRequest17sp4(_Username, xmlns)
                 If SendData(request) Then
                     Return True
@@ -124,7 +119,6 @@ Partial Public Class Interop
             ''' Sets call waiting on or off for the user in the Username field.
             ''' </summary>
             Function UserCallWaitingModifyRequest(ByVal isActive As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserCallWaitingModifyRequest(Username, xmlns, isActive)
                 If SendData(request) Then
                     Return True
@@ -136,7 +130,6 @@ Partial Public Class Interop
             ''' Same change for the user named by _Username.
             ''' </summary>
             Function UserCallWaitingModifyRequest(ByVal _Username As String, ByVal isActive As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserCallWaitingModifyRequest(_Username, xmlns, isActive)
                 If SendData(request) Then
                     Return True
@@ -178,7 +171,6 @@ Partial Public Class Interop
             ''' before calling.
             ''' </summary>
             Function UserRemoteOfficeGetRequest()
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserRemoteOfficeGetRequest(Username, xmlns)
                 If SendData(request) Then
                     Return True
@@ -190,7 +182,6 @@ Partial Public Class Interop
             ''' Updates remote office for the user in the Username field.
             ''' </summary>
             Function UserRemoteOfficeModifyRequest(ByVal isActive As Boolean, ByVal PhoneNumber As String)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserRemoteOfficeModifyRequest(Username, xmlns, isActive, PhoneNumber)
                 If SendData(request) Then
                     Return True
@@ -202,7 +193,6 @@ Partial Public Class Interop
             ''' Same change for the user named by _Username.
             ''' </summary>
             Function UserRemoteOfficeModifyRequest(ByVal _Username As String, ByVal isActive As Boolean, ByVal PhoneNumber As String)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserRemoteOfficeModifyRequest(_Username, xmlns, isActive, PhoneNumber)
                 If SendData(request) Then
                     Return True
@@ -240,7 +230,6 @@ Partial Public Class Interop
             ''' through UserVoiceMessagingUserGetVoiceManagementResponse17.
             ''' </summary>
             Function UserVoiceMessagingUserGetVoiceManagementRequest17()
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserVoiceMessagingUserGetVoiceManagementRequest17(Username, xmlns)
                 If SendData(request) Then
                     Return True
@@ -249,7 +238,6 @@ Partial Public Class Interop
                 End If
             End Function
             Function UserVoiceMessagingUserGetVoiceManagementRequest17(ByVal _Username As String)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserVoiceMessagingUserGetVoiceManagementRequest17(_Username, xmlns)
                 If SendData(request) Then
                     Return True
@@ -263,7 +251,6 @@ Partial Public Class Interop
             ''' the builder. The overloads below carry the full set of voice management fields.
             ''' </summary>
             Function UserVoiceMessagingUserModifyVoiceManagementRequest(ByVal userID As String, ByVal isActive As Boolean, ByVal transferOnZeroToPhoneNumber As Boolean, ByVal transferPhoneNumber As String, ByVal alwaysRedirectToVoiceMail As Boolean, ByVal busyRedirectToVoiceMail As Boolean, ByVal noAnswerRedirectToVoiceMail As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserVoiceMessagingUserModifyVoiceManagementRequest(userID, xmlns, isActive, transferOnZeroToPhoneNumber, transferPhoneNumber, alwaysRedirectToVoiceMail, busyRedirectToVoiceMail, noAnswerRedirectToVoiceMail)
                 If SendData(request) Then
                     Return True
@@ -277,7 +264,6 @@ Partial Public Class Interop
             ''' response. A read-modify-write can therefore pass them straight through.
             ''' </summary>
             Function UserVoiceMessagingUserModifyVoiceManagementRequest(ByVal isActive As Boolean, ByVal processing As String, ByVal voiceMessageDeliveryEmailAddress As String, ByVal usePhoneMessageWaitingIndicator As Boolean, ByVal sendVoiceMessageNotifyEmail As Boolean, ByVal voiceMessageNotifyEmailAddress As String, ByVal sendCarbonCopyVoiceMessage As Boolean, ByVal voiceMessageCarbonCopyEmailAddress As String, ByVal transferOnZeroToPhoneNumber As Boolean, ByVal transferPhoneNumber As String, ByVal alwaysRedirectToVoiceMail As Boolean, ByVal busyRedirectToVoiceMail As Boolean, ByVal noAnswerRedirectToVoiceMail As Boolean, ByVal outOfPrimaryZoneRedirectToVoiceMail As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserVoiceMessagingUserModifyVoiceManagementRequest(Username, xmlns, isActive, processing, voiceMessageDeliveryEmailAddress, usePhoneMessageWaitingIndicator, sendVoiceMessageNotifyEmail, voiceMessageNotifyEmailAddress, sendCarbonCopyVoiceMessage, voiceMessageCarbonCopyEmailAddress, transferOnZeroToPhoneNumber, transferPhoneNumber, alwaysRedirectToVoiceMail, busyRedirectToVoiceMail, noAnswerRedirectToVoiceMail, outOfPrimaryZoneRedirectToVoiceMail)
                 If SendData(request) Then
                     Return True
@@ -289,7 +275,6 @@ Partial Public Class Interop
             ''' Same full update for the user named by _Username.
             ''' </summary>
             Function UserVoiceMessagingUserModifyVoiceManagementRequest(ByVal _Username As String, ByVal isActive As Boolean, ByVal processing As String, ByVal voiceMessageDeliveryEmailAddress As String, ByVal usePhoneMessageWaitingIndicator As Boolean, ByVal sendVoiceMessageNotifyEmail As Boolean, ByVal voiceMessageNotifyEmailAddress As String, ByVal sendCarbonCopyVoiceMessage As Boolean, ByVal voiceMessageCarbonCopyEmailAddress As String, ByVal transferOnZeroToPhoneNumber As Boolean, ByVal transferPhoneNumber As String, ByVal alwaysRedirectToVoiceMail As Boolean, ByVal busyRedirectToVoiceMail As Boolean, ByVal noAnswerRedirectToVoiceMail As Boolean, ByVal outOfPrimaryZoneRedirectToVoiceMail As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.UserVoiceMessagingUserModifyVoiceManagementRequest(_Username, xmlns, isActive, processing, voiceMessageDeliveryEmailAddress, usePhoneMessageWaitingIndicator, sendVoiceMessageNotifyEmail, voiceMessageNotifyEmailAddress, sendCarbonCopyVoiceMessage, voiceMessageCarbonCopyEmailAddress, transferOnZeroToPhoneNumber, transferPhoneNumber, alwaysRedirectToVoiceMail, busyRedirectToVoiceMail, noAnswerRedirectToVoiceMail, outOfPrimaryZoneRedirectToVoiceMail)
                 If SendData(request) Then
                     Return True
@@ -375,7 +360,6 @@ Partial Public Class Interop
             ''' No overload uses the Username field.
             ''' </summary>
             Function VoiceMail_DisableNoAnswer(ByVal _Username As String, ByVal noAnswerRedirectToVoiceMail As Boolean)
-                Dim failureReason As New ArrayList
                 Dim request As String = XMLResp.OCI.VoiceMail_DisableNoAnswer(_Username, xmlns, noAnswerRedirectToVoiceMail)
                 If SendData(request) Then
                     Return True

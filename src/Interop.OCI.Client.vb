@@ -202,7 +202,7 @@ Partial Public Class Interop
                     Dim toNumber As String = ""
                     Dim after As String = ""
                     Dim timeout As String = ""
-                    Dim ann1 As String = ""
+                    Dim playAnnouncement As String = ""
                     Dim msg As String = ""
                     For Each n As System.Xml.XmlNode In nodes
                         Select Case n.Name
@@ -215,7 +215,7 @@ Partial Public Class Interop
                             Case "timeoutSeconds"
                                 timeout = n.InnerXml
                             Case "playAnnouncementBeforeOverflowProcessing"
-                                ann1 = n.InnerXml
+                                playAnnouncement = n.InnerXml
                             Case "audioMessageSelection"
                                 msg = n.InnerXml
 
@@ -234,7 +234,7 @@ Partial Public Class Interop
                     ' Six values follow the sender: action, transfer number, overflowAfterTimeout,
                     ' timeoutSeconds, playAnnouncementBeforeOverflowProcessing,
                     ' audioMessageSelection. Subscribers depend on this order.
-                    Raise(GroupCallCenterOverflowGetResponse17Event, New Object() {Me, action, toNumber, after, timeout, ann1, msg})
+                    Raise(GroupCallCenterOverflowGetResponse17Event, New Object() {Me, action, toNumber, after, timeout, playAnnouncement, msg})
                 Catch ex As Exception
 
                 End Try

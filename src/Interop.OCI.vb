@@ -12,7 +12,6 @@ Partial Public Class Interop
             ''' event. The return type is Object, so callers receive a boxed Boolean.
             ''' </summary>
             Public Function UserAnonymousCallRejectionModifyRequest(ByVal isActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(Username, xmlns, isActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -25,7 +24,6 @@ Partial Public Class Interop
             ''' This is the same request made for the given user instead of the Username field.
             ''' </summary>
             Public Function UserAnonymousCallRejectionModifyRequest(ByVal _Username As String, ByVal isActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(_Username, xmlns, isActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -70,7 +68,6 @@ Partial Public Class Interop
             ''' UserCallForwardingAlwaysGetResponse event.
             ''' </summary>
             Public Function UserCallForwardingAlwaysGetRequest()
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -80,7 +77,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingAlwaysGetRequest(ByVal _Username As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(_Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -94,7 +90,6 @@ Partial Public Class Interop
             ''' field in one request.
             ''' </summary>
             Public Function UserCallForwardingAlwaysModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -103,7 +98,6 @@ Partial Public Class Interop
                 End If
             End Function
             Public Function UserCallForwardingAlwaysModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -116,7 +110,6 @@ Partial Public Class Interop
             ''' This builds the same request as the overload above that takes userid.
             ''' </summary>
             Public Function new_UserCallForwardingAlwaysModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -171,7 +164,6 @@ Partial Public Class Interop
             ''' handled by Client_UserCallForwardingNoAnswerGetResponse13mp16.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerGetRequest13mp16()
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -181,7 +173,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingNoAnswerGetRequest13mp16(ByVal _Username As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(_Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -195,7 +186,6 @@ Partial Public Class Interop
             ''' number out of the request.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal numberOfRings As Integer)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, numberOfRings)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -208,7 +198,6 @@ Partial Public Class Interop
             ''' This sends active state and target number for the given user without a ring count.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -221,7 +210,6 @@ Partial Public Class Interop
             ''' This sends all three no-answer values for the Username field.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal numberOfRings As Integer)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -235,7 +223,6 @@ Partial Public Class Interop
             ''' an explicit user.
             ''' </summary>
             Public Function new_UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal numberOfRings As Integer)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -286,7 +273,6 @@ Partial Public Class Interop
             ''' UserCallForwardingBusyGetResponseEvent.
             ''' </summary>
             Public Function UserCallForwardingBusyGetRequest()
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -296,7 +282,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingBusyGetRequest(ByVal _Username As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(_Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -309,7 +294,6 @@ Partial Public Class Interop
             ''' There is no ring-splash argument here, unlike the always-forwarding request.
             ''' </summary>
             Public Function UserCallForwardingBusyModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -319,7 +303,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingBusyModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -362,7 +345,6 @@ Partial Public Class Interop
             ''' UserDoNotDisturbGetResponseEvent.
             ''' </summary>
             Public Function UserDoNotDisturbGetRequest()
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbGetRequest(Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -372,7 +354,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserDoNotDisturbGetRequest(ByVal _Username As String)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbGetRequest(_Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -386,7 +367,6 @@ Partial Public Class Interop
             ''' changing only one.
             ''' </summary>
             Public Function UserDoNotDisturbModifyRequest(ByVal isActive As Boolean, ByVal isRingSplashActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(Username, xmlns, isActive, isRingSplashActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -396,7 +376,6 @@ Partial Public Class Interop
             End Function
 
             Public Function UserDoNotDisturbModifyRequest(ByVal _username As String, ByVal isActive As Boolean, ByVal isRingSplashActive As Boolean)
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(_username, xmlns, isActive, isRingSplashActive)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -439,7 +418,6 @@ Partial Public Class Interop
             ''' Username field.
             ''' </summary>
             Public Function UserCommPilotExpressGetRequest()
-                Dim returnValue As New ArrayList
                 Dim xmlResponse As String = XMLResp.OCI.UserCommPilotExpressGetRequest(Username, xmlns)
                 If SendData(xmlResponse) = True Then
                     Return True
@@ -454,7 +432,6 @@ Partial Public Class Interop
             ''' unchanged.
             ''' </summary>
             Public Function UserCommPilotExpressModifyRequest(ByVal profile As IncomingCallsCommPilotProfile, ByVal aio_additionalPhoneNumberToRing As String, ByVal aio_bs_action As String, ByVal aio_bs_forwardingPhoneNumber As String, ByVal aio_nas_action As String, ByVal aio_nas_forwardingPhoneNumber As String, ByVal aooo_ic_action As String, ByVal aooo_ic_forwardingPhoneNumber As String, ByVal aooo_icn_sendEmail As Boolean, ByVal aooo_icn_emailAddress As String, ByVal bs_ic_sendCallsToVoiceMailExceptExcludedNumbers As Boolean, ByVal bs_ic_excludedPhoneNumber01 As String, ByVal bs_ic_excludedPhoneNumber02 As String, ByVal bs_ic_excludedPhoneNumber03 As String, ByVal bs_ic_forwardExcludedNumbersTo As String, ByVal bs_vmn_sendEmail As Boolean, ByVal bs_vmn_emailAddress As String, ByVal una_ic_sendCallsToVoiceMailExceptExcludedNumbers As Boolean, ByVal una_ic_excludedPhoneNumber01 As String, ByVal una_ic_excludedPhoneNumber02 As String, ByVal una_ic_excludedPhoneNumber03 As String, ByVal una_ic_forwardExcludedNumbersTo As String, ByVal una_voiceMailGreeting As String)
-                Dim returnValue As New ArrayList
                 ' All values go through positionally in the declared order. Most are Strings, so
                 ' swapping two arguments still compiles and writes the values into the wrong
                 ' fields.

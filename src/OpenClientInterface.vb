@@ -419,7 +419,6 @@ Partial Public Class OCI
         ''' </summary>
         Public Function UserAnonymousCallRejectionGetRequest() As Object
             Dim RequestXML As String
-            Dim _MacAddressList As New ArrayList
             RequestXML = XMLResp.OCI.UserAnonymousCallRejectionGetRequest(Username, xmlns)
             If SendData(RequestXML) = True Then
                 Return True
@@ -432,7 +431,6 @@ Partial Public Class OCI
         ''' </summary>
         Public Function UserAnonymousCallRejectionGetRequest(ByVal _Username As String) As Object
             Dim RequestXML As String
-            Dim _MacAddressLiat As New ArrayList
             RequestXML = XMLResp.OCI.UserAnonymousCallRejectionGetRequest(_Username, xmlns)
             If SendData(RequestXML) = True Then
                 Return True
