@@ -3,7 +3,6 @@ Option Explicit On
 Imports System.Enum
 Imports System.Xml
 Imports System.Text
-Imports PasscoderesetTool.Helpers
 Imports PasscoderesetTool.Schema.R17
 
 Partial Public Class Interop

@@ -157,8 +157,8 @@ Public Class XMLResp
             Return query
         End Function
 
-        Public Shared Function UserGetRequest17(ByVal iserId As String, ByVal xmlns As String)
-            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserGetRequest17"" echo=""UserGetRequest17"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><userId>" & iserId & "</userId></command></BroadsoftDocument>"""
+        Public Shared Function UserGetRequest17(ByVal userId As String, ByVal xmlns As String)
+            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserGetRequest17"" echo=""UserGetRequest17"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><userId>" & userId & "</userId></command></BroadsoftDocument>"""
             Return query
 
         End Function
@@ -288,18 +288,18 @@ Public Class XMLResp
             Return query
         End Function
         Public Shared Function UserSimultaneousRingPersonalModifyRequest17(ByVal Username As String, ByVal xmlns As String, ByVal isActive As Boolean, ByVal doNotRingIfOnCall As Boolean, ByVal numbers As DataTable)
-            Dim xml_simultaneousRingNubmerList As String = ""
+            Dim xml_simultaneousRingNumberList As String = ""
 
             For Each row As DataRow In numbers.Rows
-                xml_simultaneousRingNubmerList += "<simultaneousRingNumber><phoneNumber>" + row("phoneNumber").ToString + "</phoneNumber><answerConfirmationRequired>" + row("answerConfirmationRequired").ToString.ToLower + " </answerConfirmationRequired></simultaneousRingNumber>"
+                xml_simultaneousRingNumberList += "<simultaneousRingNumber><phoneNumber>" + row("phoneNumber").ToString + "</phoneNumber><answerConfirmationRequired>" + row("answerConfirmationRequired").ToString.ToLower + " </answerConfirmationRequired></simultaneousRingNumber>"
 
             Next
 
-            If xml_simultaneousRingNubmerList.Trim <> "" Then
-                xml_simultaneousRingNubmerList = "<simultaneousRingNumberList>" & xml_simultaneousRingNubmerList & "</simultaneousRingNumberList>"
+            If xml_simultaneousRingNumberList.Trim <> "" Then
+                xml_simultaneousRingNumberList = "<simultaneousRingNumberList>" & xml_simultaneousRingNumberList & "</simultaneousRingNumberList>"
             End If
 
-            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserSimultaneousRingPersonalModifyRequest17"" echo=""UserSimultaneousRingPersonalModifyRequest17"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><userId>" & Username & "</userId><isActive>" & isActive.ToString.ToLower & "</isActive><doNotRingIfOnCall>" & doNotRingIfOnCall.ToString.ToLower & "</doNotRingIfOnCall>" & xml_simultaneousRingNubmerList & "</command></BroadsoftDocument>"""
+            Dim query As String = "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><BroadsoftDocument protocol=""OCI"" xmlns=""C""><sessionId xmlns="""">" & xmlns & "</sessionId><command xsi:type=""UserSimultaneousRingPersonalModifyRequest17"" echo=""UserSimultaneousRingPersonalModifyRequest17"" xmlns="""" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><userId>" & Username & "</userId><isActive>" & isActive.ToString.ToLower & "</isActive><doNotRingIfOnCall>" & doNotRingIfOnCall.ToString.ToLower & "</doNotRingIfOnCall>" & xml_simultaneousRingNumberList & "</command></BroadsoftDocument>"""
             Return query
         End Function
         Public Shared Function UserSimultaneousRingPersonalDeletePhoneNumberRequest(ByVal Username As String, ByVal xmlns As String, ByVal numbers_deleted As ArrayList)
