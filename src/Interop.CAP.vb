@@ -7,7 +7,6 @@ Imports System.Threading
 Imports System.Timers
 Imports System.Data
 Imports System.ComponentModel
-Imports System.Data.SqlClient
 
 Partial Public Class Interop
     Partial Public Class CAP
@@ -40,7 +39,7 @@ Partial Public Class Interop
             ''' VB array bounds are inclusive, so this buffer holds 8193 bytes. Reads request at
             ''' most BYTES_TO_READ (8192).
             ''' </summary>
-            Private Shared byReadBuffer As Byte() = New Byte(8192) {}
+            Private Shared byReadBuffer As Byte() = New Byte(BYTES_TO_READ) {}
             ''' <summary>
             ''' Decodes the reads of the connection, keeping a character split across two reads.
             ''' </summary>

@@ -30,7 +30,7 @@ Partial Public Class Interop
             ''' VB array bounds give the upper index, not the length, so this buffer holds 2049
             ''' bytes, one more than BYTES_TO_READ. A read of BYTES_TO_READ bytes always fits.
             ''' </summary>
-            Private Shared byReadBuffer As Byte() = New Byte(2048) {}
+            Private Shared byReadBuffer As Byte() = New Byte(BYTES_TO_READ) {}
             Private Shared IsConnectionSuccessful As Boolean = False
             ''' <summary>
             ''' Starts unsignaled. A ManualResetEvent stays signaled after Set until Reset is

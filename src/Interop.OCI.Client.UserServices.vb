@@ -293,7 +293,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -309,7 +309,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -350,7 +350,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -366,7 +366,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -411,7 +411,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -428,7 +428,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -444,7 +444,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -461,7 +461,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -542,7 +542,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -558,7 +558,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -594,7 +594,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -610,7 +610,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -627,7 +627,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -643,7 +643,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -690,7 +690,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -706,7 +706,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -791,7 +791,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False
@@ -818,7 +818,7 @@ Partial Public Class Interop
 
 
                 'Send the content to the server  
-                If (Me.SendData(FullRequest)) Then
+                If (SendData(FullRequest)) Then
                     Return True
                 Else
                     Return False

@@ -1,5 +1,4 @@
 Imports System.Text
-Imports System.Drawing.Imaging
 
 Public Class XMLResp
     Private Shared m_IsClientLicense3 As Boolean = True
