@@ -30,26 +30,26 @@ Partial Class frmMain
         Me.lstGroups = New System.Windows.Forms.ListBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.LinkLabel4 = New System.Windows.Forms.LinkLabel()
-        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel()
-        Me.ListView1 = New System.Windows.Forms.ListView()
+        Me.lnkDeselectAll = New System.Windows.Forms.LinkLabel()
+        Me.lnkSelectAll = New System.Windows.Forms.LinkLabel()
+        Me.userList = New System.Windows.Forms.ListView()
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader4 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnUsersNext = New System.Windows.Forms.Button()
         Me.tabPasscode = New System.Windows.Forms.TabPage()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.LinkLabel5 = New System.Windows.Forms.LinkLabel()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.lnkUniquePasscodes = New System.Windows.Forms.LinkLabel()
+        Me.btnPasscodeNext = New System.Windows.Forms.Button()
         Me.StatusStrip2 = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.cmbPasscode = New System.Windows.Forms.ToolStripSplitButton()
-        Me.LinkLabel2 = New System.Windows.Forms.LinkLabel()
+        Me.lnkGeneratePasscode = New System.Windows.Forms.LinkLabel()
         Me.lblPassCode = New System.Windows.Forms.Label()
         Me.tabReset = New System.Windows.Forms.TabPage()
         Me.exportIcon = New System.Windows.Forms.PictureBox()
-        Me.LinkLabel3 = New System.Windows.Forms.LinkLabel()
+        Me.lnkResetPasscode = New System.Windows.Forms.LinkLabel()
         Me.resetList = New System.Windows.Forms.ListView()
         Me.ColumnHeader5 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader6 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -121,10 +121,10 @@ Partial Class frmMain
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.GroupBox2.Controls.Add(Me.Label1)
-        Me.GroupBox2.Controls.Add(Me.LinkLabel4)
-        Me.GroupBox2.Controls.Add(Me.LinkLabel1)
-        Me.GroupBox2.Controls.Add(Me.ListView1)
-        Me.GroupBox2.Controls.Add(Me.Button1)
+        Me.GroupBox2.Controls.Add(Me.lnkDeselectAll)
+        Me.GroupBox2.Controls.Add(Me.lnkSelectAll)
+        Me.GroupBox2.Controls.Add(Me.userList)
+        Me.GroupBox2.Controls.Add(Me.btnUsersNext)
         Me.GroupBox2.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GroupBox2.Location = New System.Drawing.Point(193, 3)
         Me.GroupBox2.Margin = New System.Windows.Forms.Padding(4)
@@ -145,44 +145,44 @@ Partial Class frmMain
         Me.Label1.TabIndex = 38
         Me.Label1.Text = "/"
         '
-        'LinkLabel4
+        'lnkDeselectAll
         '
-        Me.LinkLabel4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel4.AutoSize = True
-        Me.LinkLabel4.Location = New System.Drawing.Point(66, 473)
-        Me.LinkLabel4.Name = "LinkLabel4"
-        Me.LinkLabel4.Size = New System.Drawing.Size(66, 13)
-        Me.LinkLabel4.TabIndex = 37
-        Me.LinkLabel4.TabStop = True
-        Me.LinkLabel4.Text = "Deselect All"
+        Me.lnkDeselectAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lnkDeselectAll.AutoSize = True
+        Me.lnkDeselectAll.Location = New System.Drawing.Point(66, 473)
+        Me.lnkDeselectAll.Name = "lnkDeselectAll"
+        Me.lnkDeselectAll.Size = New System.Drawing.Size(66, 13)
+        Me.lnkDeselectAll.TabIndex = 37
+        Me.lnkDeselectAll.TabStop = True
+        Me.lnkDeselectAll.Text = "Deselect All"
         '
-        'LinkLabel1
+        'lnkSelectAll
         '
-        Me.LinkLabel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel1.AutoSize = True
-        Me.LinkLabel1.Location = New System.Drawing.Point(7, 473)
-        Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(53, 13)
-        Me.LinkLabel1.TabIndex = 36
-        Me.LinkLabel1.TabStop = True
-        Me.LinkLabel1.Text = "Select All"
+        Me.lnkSelectAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lnkSelectAll.AutoSize = True
+        Me.lnkSelectAll.Location = New System.Drawing.Point(7, 473)
+        Me.lnkSelectAll.Name = "lnkSelectAll"
+        Me.lnkSelectAll.Size = New System.Drawing.Size(53, 13)
+        Me.lnkSelectAll.TabIndex = 36
+        Me.lnkSelectAll.TabStop = True
+        Me.lnkSelectAll.Text = "Select All"
         '
-        'ListView1
+        'userList
         '
-        Me.ListView1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.userList.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListView1.CheckBoxes = True
-        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4})
-        Me.ListView1.FullRowSelect = True
-        Me.ListView1.GridLines = True
-        Me.ListView1.Location = New System.Drawing.Point(7, 16)
-        Me.ListView1.Margin = New System.Windows.Forms.Padding(4)
-        Me.ListView1.Name = "ListView1"
-        Me.ListView1.Size = New System.Drawing.Size(566, 443)
-        Me.ListView1.TabIndex = 0
-        Me.ListView1.UseCompatibleStateImageBehavior = False
-        Me.ListView1.View = System.Windows.Forms.View.Details
+        Me.userList.CheckBoxes = True
+        Me.userList.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4})
+        Me.userList.FullRowSelect = True
+        Me.userList.GridLines = True
+        Me.userList.Location = New System.Drawing.Point(7, 16)
+        Me.userList.Margin = New System.Windows.Forms.Padding(4)
+        Me.userList.Name = "userList"
+        Me.userList.Size = New System.Drawing.Size(566, 443)
+        Me.userList.TabIndex = 0
+        Me.userList.UseCompatibleStateImageBehavior = False
+        Me.userList.View = System.Windows.Forms.View.Details
         '
         'ColumnHeader1
         '
@@ -204,23 +204,23 @@ Partial Class frmMain
         Me.ColumnHeader4.Text = "Number"
         Me.ColumnHeader4.Width = 120
         '
-        'Button1
+        'btnUsersNext
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Location = New System.Drawing.Point(444, 466)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(130, 28)
-        Me.Button1.TabIndex = 35
-        Me.Button1.Text = "Next"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnUsersNext.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnUsersNext.Location = New System.Drawing.Point(444, 466)
+        Me.btnUsersNext.Name = "btnUsersNext"
+        Me.btnUsersNext.Size = New System.Drawing.Size(130, 28)
+        Me.btnUsersNext.TabIndex = 35
+        Me.btnUsersNext.Text = "Next"
+        Me.btnUsersNext.UseVisualStyleBackColor = True
         '
         'tabPasscode
         '
         Me.tabPasscode.Controls.Add(Me.Label2)
-        Me.tabPasscode.Controls.Add(Me.LinkLabel5)
-        Me.tabPasscode.Controls.Add(Me.Button2)
+        Me.tabPasscode.Controls.Add(Me.lnkUniquePasscodes)
+        Me.tabPasscode.Controls.Add(Me.btnPasscodeNext)
         Me.tabPasscode.Controls.Add(Me.StatusStrip2)
-        Me.tabPasscode.Controls.Add(Me.LinkLabel2)
+        Me.tabPasscode.Controls.Add(Me.lnkGeneratePasscode)
         Me.tabPasscode.Controls.Add(Me.lblPassCode)
         Me.tabPasscode.Location = New System.Drawing.Point(4, 22)
         Me.tabPasscode.Name = "tabPasscode"
@@ -242,28 +242,28 @@ Partial Class frmMain
         Me.Label2.Text = "or"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'LinkLabel5
+        'lnkUniquePasscodes
         '
-        Me.LinkLabel5.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lnkUniquePasscodes.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel5.Font = New System.Drawing.Font("Segoe UI", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LinkLabel5.Location = New System.Drawing.Point(2, 238)
-        Me.LinkLabel5.Name = "LinkLabel5"
-        Me.LinkLabel5.Size = New System.Drawing.Size(775, 45)
-        Me.LinkLabel5.TabIndex = 37
-        Me.LinkLabel5.TabStop = True
-        Me.LinkLabel5.Text = "Generate a Unique Passcode for Each User"
-        Me.LinkLabel5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lnkUniquePasscodes.Font = New System.Drawing.Font("Segoe UI", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lnkUniquePasscodes.Location = New System.Drawing.Point(2, 238)
+        Me.lnkUniquePasscodes.Name = "lnkUniquePasscodes"
+        Me.lnkUniquePasscodes.Size = New System.Drawing.Size(775, 45)
+        Me.lnkUniquePasscodes.TabIndex = 37
+        Me.lnkUniquePasscodes.TabStop = True
+        Me.lnkUniquePasscodes.Text = "Generate a Unique Passcode for Each User"
+        Me.lnkUniquePasscodes.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'Button2
+        'btnPasscodeNext
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(644, 455)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(130, 28)
-        Me.Button2.TabIndex = 36
-        Me.Button2.Text = "Next"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.btnPasscodeNext.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnPasscodeNext.Location = New System.Drawing.Point(644, 455)
+        Me.btnPasscodeNext.Name = "btnPasscodeNext"
+        Me.btnPasscodeNext.Size = New System.Drawing.Size(130, 28)
+        Me.btnPasscodeNext.TabIndex = 36
+        Me.btnPasscodeNext.Text = "Next"
+        Me.btnPasscodeNext.UseVisualStyleBackColor = True
         '
         'StatusStrip2
         '
@@ -288,18 +288,18 @@ Partial Class frmMain
         Me.cmbPasscode.Name = "cmbPasscode"
         Me.cmbPasscode.Size = New System.Drawing.Size(16, 20)
         '
-        'LinkLabel2
+        'lnkGeneratePasscode
         '
-        Me.LinkLabel2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lnkGeneratePasscode.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel2.Font = New System.Drawing.Font("Segoe UI", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LinkLabel2.Location = New System.Drawing.Point(2, 52)
-        Me.LinkLabel2.Name = "LinkLabel2"
-        Me.LinkLabel2.Size = New System.Drawing.Size(775, 45)
-        Me.LinkLabel2.TabIndex = 4
-        Me.LinkLabel2.TabStop = True
-        Me.LinkLabel2.Text = "Click to Generate a New Passcode"
-        Me.LinkLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lnkGeneratePasscode.Font = New System.Drawing.Font("Segoe UI", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lnkGeneratePasscode.Location = New System.Drawing.Point(2, 52)
+        Me.lnkGeneratePasscode.Name = "lnkGeneratePasscode"
+        Me.lnkGeneratePasscode.Size = New System.Drawing.Size(775, 45)
+        Me.lnkGeneratePasscode.TabIndex = 4
+        Me.lnkGeneratePasscode.TabStop = True
+        Me.lnkGeneratePasscode.Text = "Click to Generate a New Passcode"
+        Me.lnkGeneratePasscode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblPassCode
         '
@@ -316,7 +316,7 @@ Partial Class frmMain
         'tabReset
         '
         Me.tabReset.Controls.Add(Me.exportIcon)
-        Me.tabReset.Controls.Add(Me.LinkLabel3)
+        Me.tabReset.Controls.Add(Me.lnkResetPasscode)
         Me.tabReset.Controls.Add(Me.resetList)
         Me.tabReset.Location = New System.Drawing.Point(4, 22)
         Me.tabReset.Name = "tabReset"
@@ -337,19 +337,19 @@ Partial Class frmMain
         Me.exportIcon.TabIndex = 6
         Me.exportIcon.TabStop = False
         '
-        'LinkLabel3
+        'lnkResetPasscode
         '
-        Me.LinkLabel3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lnkResetPasscode.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.LinkLabel3.Font = New System.Drawing.Font("Segoe UI", 26.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LinkLabel3.ImageAlign = System.Drawing.ContentAlignment.TopCenter
-        Me.LinkLabel3.Location = New System.Drawing.Point(1, 466)
-        Me.LinkLabel3.Name = "LinkLabel3"
-        Me.LinkLabel3.Size = New System.Drawing.Size(775, 44)
-        Me.LinkLabel3.TabIndex = 5
-        Me.LinkLabel3.TabStop = True
-        Me.LinkLabel3.Text = "Reset Passcode"
-        Me.LinkLabel3.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.lnkResetPasscode.Font = New System.Drawing.Font("Segoe UI", 26.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lnkResetPasscode.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.lnkResetPasscode.Location = New System.Drawing.Point(1, 466)
+        Me.lnkResetPasscode.Name = "lnkResetPasscode"
+        Me.lnkResetPasscode.Size = New System.Drawing.Size(775, 44)
+        Me.lnkResetPasscode.TabIndex = 5
+        Me.lnkResetPasscode.TabStop = True
+        Me.lnkResetPasscode.Text = "Reset Passcode"
+        Me.lnkResetPasscode.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'resetList
         '
@@ -411,31 +411,31 @@ Partial Class frmMain
     Friend WithEvents status As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents tabUsers As System.Windows.Forms.TabPage
-    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents lnkSelectAll As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnUsersNext As System.Windows.Forms.Button
     Friend WithEvents lstGroups As System.Windows.Forms.ListBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents userList As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
     Friend WithEvents tabPasscode As System.Windows.Forms.TabPage
-    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkGeneratePasscode As System.Windows.Forms.LinkLabel
     Friend WithEvents lblPassCode As System.Windows.Forms.Label
     Friend WithEvents StatusStrip2 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents cmbPasscode As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnPasscodeNext As System.Windows.Forms.Button
     Friend WithEvents tabReset As System.Windows.Forms.TabPage
     Friend WithEvents resetList As System.Windows.Forms.ListView
     Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkResetPasscode As System.Windows.Forms.LinkLabel
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents LinkLabel4 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkDeselectAll As System.Windows.Forms.LinkLabel
     Friend WithEvents exportIcon As System.Windows.Forms.PictureBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents LinkLabel5 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkUniquePasscodes As System.Windows.Forms.LinkLabel
 End Class

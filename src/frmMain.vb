@@ -11,16 +11,14 @@ Public Class frmMain
     Private m_currentGroupListItem As String
     Private m_UserGetListInGroupRequestInProcess As Boolean = False
     Private m_currentGroupID As String = Nothing
-    Private m_autoReset As New System.Threading.AutoResetEvent(False)
     Private m_autoResetGetUsers As New System.Threading.AutoResetEvent(False)
-    Private m_autoResetGetUsersDevices As New System.Threading.AutoResetEvent(False)
     Public Event updateStatus(ByVal sender As Object, ByVal users As String)
     Private maxLength As Integer = 8
     Private minLength As Integer = 4
     Private selectedLength As Integer = 4
     Private listOfSelectedUsers As New List(Of String)
     Private UniquePasscode As Boolean = False
-    Private tt As System.Windows.Forms.ToolTip
+    Private exportToolTip As System.Windows.Forms.ToolTip
     Private resetRun As Boolean = False
     Private Const ResetAwaited As String = "Awaiting the Server's Answer."
     Private Shared ReadOnly m_rng As New System.Security.Cryptography.RNGCryptoServiceProvider()
@@ -35,8 +33,8 @@ Public Class frmMain
         isEnterprise = isEnt
         broadworks = bw
 
-        tt = New System.Windows.Forms.ToolTip
-        tt.SetToolTip(exportIcon, "Export Results to CSV")
+        exportToolTip = New System.Windows.Forms.ToolTip
+        exportToolTip.SetToolTip(exportIcon, "Export Results to CSV")
 
         ' Add any initialization after the InitializeComponent() call.
 
@@ -124,7 +122,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lstGroups_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstGroups.SelectedIndexChanged
-        ListView1.Items.Clear()
+        userList.Items.Clear()
 
         Dim currentGroupText As String
         currentGroupText = lstGroups.Text
@@ -162,7 +160,7 @@ Public Class frmMain
     End Sub
 
     Private Sub broadworks_UserGetListInGroupResponse(ByVal sender As Object, userTable As DataTable) Handles broadworks.UserGetListInGroupResponse
-        ListView1.Enabled = True
+        userList.Enabled = True
 
         Dim userRow As DataRow
         Dim listitem As ListViewItem
@@ -177,10 +175,10 @@ Public Class frmMain
             If listOfSelectedUsers.Contains(userRow("User Id").ToString()) Then
                 listitem.Checked = True
             End If
-            ListView1.Items.Add(listitem)
+            userList.Items.Add(listitem)
         Next
 
-        ListView1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
+        userList.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
 
         'Can be refactored into Passcode tab
         broadworks.GroupPortalPasscodeRulesGetRequest19(serviceProviderId, groupID)
@@ -192,7 +190,7 @@ Public Class frmMain
     Private Sub broadworks_AppError(ByVal sender As Object, ByVal strType As String, ByVal strReason As String) Handles broadworks.AppError
         ' Only this exact reason string disables the user list. Other errors leave it as is.
         If strReason = "[Error 4003] Unauthorized request: UserGetListInGroupRequest" Then
-            ListView1.Enabled = False
+            userList.Enabled = False
             status.Text = "Login Not Authorised to View This Group"
         End If
         SetNextResetResult("Passcode Not Set. " & strReason)
@@ -221,31 +219,31 @@ Public Class frmMain
     End Sub
 
 
-    Private Sub ListView1_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles ListView1.ItemCheck
+    Private Sub userList_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles userList.ItemCheck
         ' ItemCheck fires before the item's Checked state changes, so the new state is read from
         ' NewValue. The Contains checks keep the list free of duplicates.
         If e.NewValue = CheckState.Checked Then
-            If Not listOfSelectedUsers.Contains(ListView1.Items(e.Index).Text) Then
-                listOfSelectedUsers.Add(ListView1.Items(e.Index).Text)
+            If Not listOfSelectedUsers.Contains(userList.Items(e.Index).Text) Then
+                listOfSelectedUsers.Add(userList.Items(e.Index).Text)
             End If
             status.Text = listOfSelectedUsers.Count & " Users Selected."
         End If
         If e.NewValue = CheckState.Unchecked Then
-            If listOfSelectedUsers.Contains(ListView1.Items(e.Index).Text) Then
-                listOfSelectedUsers.Remove(ListView1.Items(e.Index).Text)
+            If listOfSelectedUsers.Contains(userList.Items(e.Index).Text) Then
+                listOfSelectedUsers.Remove(userList.Items(e.Index).Text)
             End If
             status.Text = listOfSelectedUsers.Count & " Users Selected."
         End If
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        For Each item As ListViewItem In ListView1.Items
+    Private Sub lnkSelectAll_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSelectAll.LinkClicked
+        For Each item As ListViewItem In userList.Items
             item.Checked = True
         Next
 
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnUsersNext_Click(sender As Object, e As EventArgs) Handles btnUsersNext.Click
         ' At least one user must be selected before moving to the passcode tab.
         If listOfSelectedUsers.Count = 0 Then
             MsgBox("Please select users first.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Select Users")
@@ -257,7 +255,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
+    Private Sub lnkGeneratePasscode_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkGeneratePasscode.LinkClicked
         lblPassCode.Text = GeneratePasscode(selectedLength)
         ' One shared code for all users. This cancels any earlier unique-code choice.
         UniquePasscode = False
@@ -322,7 +320,7 @@ Public Class frmMain
         Return buffer(0) Mod 9
     End Function
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnPasscodeNext_Click(sender As Object, e As EventArgs) Handles btnPasscodeNext.Click
         ' "****" is the label's initial text and marks that no shared code has been generated yet.
         If Not lblPassCode.Text = "****" Then
             tabControl1.SelectTab(2)
@@ -331,13 +329,13 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub LinkLabel4_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
-        For Each item As ListViewItem In ListView1.Items
+    Private Sub lnkDeselectAll_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDeselectAll.LinkClicked
+        For Each item As ListViewItem In userList.Items
             item.Checked = False
         Next
     End Sub
 
-    Private Sub LinkLabel3_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
+    Private Sub lnkResetPasscode_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkResetPasscode.LinkClicked
         For Each item As ListViewItem In resetList.Items
             ' The row shows the server's answer when it arrives; answers come in the order sent.
             item.SubItems(2).Text = ResetAwaited
@@ -445,7 +443,7 @@ Public Class frmMain
         Return True
     End Function
 
-    Private Sub LinkLabel5_LinkClicked_1(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
+    Private Sub lnkUniquePasscodes_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUniquePasscodes.LinkClicked
         ' Unique mode: the reset tab's Enter handler generates one code per user.
         UniquePasscode = True
         tabControl1.SelectTab(2)

@@ -5,7 +5,7 @@ Public Class MainWindowTests
     Private Shared Function OpenMain() As frmMain
         Dim main As New frmMain(StandIn.ServiceProviderId, "velmelix.test", "", True, StandIn.ConnectOci())
         main.Show()
-        Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+        Dim users As ListView = UI.Field(Of ListView)(main, "userList")
         Assert.True(UI.WaitFor(Function() users.Items.Count = 3 AndAlso Not Application.OpenForms.OfType(Of ProgressForm)().Any()))
         Return main
     End Function
@@ -15,7 +15,7 @@ Public Class MainWindowTests
         Using main As frmMain = OpenMain()
             Dim groups As ListBox = UI.Field(Of ListBox)(main, "lstGroups")
             Assert.Equal({"Sales - Sales Team", "Board - Board Room", "Help-Desk - Help Desk"}, groups.Items.Cast(Of String)().ToArray())
-            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+            Dim users As ListView = UI.Field(Of ListView)(main, "userList")
             Assert.Equal("alice@velmelix.test", users.Items(0).Text)
             Assert.Equal({"Archer", "Alice", "5550101"}, {users.Items(0).SubItems(1).Text, users.Items(0).SubItems(2).Text, users.Items(0).SubItems(3).Text})
             Assert.True(UI.WaitFor(Function() UI.Field(Of ToolStripStatusLabel)(main, "status").Text = "Group Loaded Successfully. 3 Users Found."))
@@ -28,19 +28,19 @@ Public Class MainWindowTests
             UI.Field(Of ListBox)(main, "lstGroups").SelectedIndex = 1
             Dim status As ToolStripStatusLabel = UI.Field(Of ToolStripStatusLabel)(main, "status")
             Assert.True(UI.WaitFor(Function() status.Text = "Login Not Authorised to View This Group"), status.Text)
-            Assert.False(UI.Field(Of ListView)(main, "ListView1").Enabled)
-            Assert.Empty(UI.Field(Of ListView)(main, "ListView1").Items)
+            Assert.False(UI.Field(Of ListView)(main, "userList").Enabled)
+            Assert.Empty(UI.Field(Of ListView)(main, "userList").Items)
         End Using
     End Sub
 
     <Fact>
     Public Sub SelectAllAndDeselectAllTickEveryUser()
         Using main As frmMain = OpenMain()
-            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
-            UI.ClickLink(main, "LinkLabel1")
+            Dim users As ListView = UI.Field(Of ListView)(main, "userList")
+            UI.ClickLink(main, "lnkSelectAll")
             Assert.True(users.Items.Cast(Of ListViewItem)().All(Function(i) i.Checked))
             Assert.Equal("3 Users Selected.", UI.Field(Of ToolStripStatusLabel)(main, "status").Text)
-            UI.ClickLink(main, "LinkLabel4")
+            UI.ClickLink(main, "lnkDeselectAll")
             Assert.False(users.Items.Cast(Of ListViewItem)().Any(Function(i) i.Checked))
             Assert.Equal("0 Users Selected.", UI.Field(Of ToolStripStatusLabel)(main, "status").Text)
         End Using
@@ -50,11 +50,11 @@ Public Class MainWindowTests
     Public Sub NextRefusesWithNoUserTicked()
         Using main As frmMain = OpenMain()
             Dim tabs As TabControl = UI.Field(Of TabControl)(main, "tabControl1")
-            Dim shown As String = UI.MessagesShown(Sub() UI.Field(Of Button)(main, "Button1").PerformClick())
+            Dim shown As String = UI.MessagesShown(Sub() UI.Field(Of Button)(main, "btnUsersNext").PerformClick())
             Assert.Contains("Please select users first.", shown)
             Assert.Equal(0, tabs.SelectedIndex)
-            UI.Field(Of ListView)(main, "ListView1").Items(1).Checked = True
-            Assert.Equal("", UI.MessagesShown(Sub() UI.Field(Of Button)(main, "Button1").PerformClick()))
+            UI.Field(Of ListView)(main, "userList").Items(1).Checked = True
+            Assert.Equal("", UI.MessagesShown(Sub() UI.Field(Of Button)(main, "btnUsersNext").PerformClick()))
             Assert.Equal(1, tabs.SelectedIndex)
         End Using
     End Sub
@@ -69,12 +69,12 @@ Public Class MainWindowTests
 
             ' A group whose ID holds a hyphen, and whose passcodes take 6 to 12 digits.
             UI.Field(Of ListBox)(main, "lstGroups").SelectedIndex = 2
-            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+            Dim users As ListView = UI.Field(Of ListView)(main, "userList")
             Assert.True(UI.WaitFor(Function() users.Items.Count = 1 AndAlso lengths.DropDownItems.Count = 7))
             Assert.Equal("henry@velmelix.test", users.Items(0).Text)
             Assert.Equal("6", lengths.Text)
             lengths.DropDownItems(6).PerformClick()
-            UI.ClickLink(main, "LinkLabel2")
+            UI.ClickLink(main, "lnkGeneratePasscode")
             Dim passcode As String = UI.Field(Of Label)(main, "lblPassCode").Text
             Assert.Matches("^[0-8]{12}$", passcode)
             Assert.DoesNotMatch("(.)\1", passcode)
@@ -86,10 +86,10 @@ Public Class MainWindowTests
     ''' </summary>
     Private Shared Function OpenWithTwoUsersTicked() As frmMain
         Dim main As frmMain = OpenMain()
-        Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+        Dim users As ListView = UI.Field(Of ListView)(main, "userList")
         users.Items(0).Checked = True
         users.Items(2).Checked = True
-        UI.Field(Of Button)(main, "Button1").PerformClick()
+        UI.Field(Of Button)(main, "btnUsersNext").PerformClick()
         Assert.True(UI.WaitFor(Function() UI.Field(Of ToolStripSplitButton)(main, "cmbPasscode").DropDownItems.Count = 3))
         Return main
     End Function
@@ -102,11 +102,11 @@ Public Class MainWindowTests
     <Fact>
     Public Sub OneSharedPasscodeGoesToEveryTickedUser()
         Using main As frmMain = OpenWithTwoUsersTicked()
-            UI.ClickLink(main, "LinkLabel2")
+            UI.ClickLink(main, "lnkGeneratePasscode")
             Dim passcode As String = UI.Field(Of Label)(main, "lblPassCode").Text
             Assert.Matches("^[0-8]{4}$", passcode)
             Assert.Equal(4, passcode.Distinct().Count())
-            UI.Field(Of Button)(main, "Button2").PerformClick()
+            UI.Field(Of Button)(main, "btnPasscodeNext").PerformClick()
             Assert.Equal(2, UI.Field(Of TabControl)(main, "tabControl1").SelectedIndex)
             Dim rows As String()() = ResetRows(main)
             Assert.Equal({"alice@velmelix.test", "carol@velmelix.test"}, rows.Select(Function(r) r(0)).ToArray())
@@ -120,7 +120,7 @@ Public Class MainWindowTests
             Dim lengths As ToolStripSplitButton = UI.Field(Of ToolStripSplitButton)(main, "cmbPasscode")
             lengths.DropDownItems(2).PerformClick()
             Assert.Equal("6", lengths.Text)
-            UI.ClickLink(main, "LinkLabel5")
+            UI.ClickLink(main, "lnkUniquePasscodes")
             Dim rows As String()() = ResetRows(main)
             Assert.Equal(2, rows.Length)
             Assert.All(rows, Sub(r) Assert.Matches("^[0-8]{6}$", r(1)))
@@ -130,13 +130,13 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ResetSendsEachUsersPasscodeToTheServer()
         Using main As frmMain = OpenWithTwoUsersTicked()
-            UI.ClickLink(main, "LinkLabel5")
+            UI.ClickLink(main, "lnkUniquePasscodes")
             Dim expected As String() = ResetRows(main).Select(Function(r) r(0) & " " & r(1)).ToArray()
             Dim printed As New IO.StringWriter
             Dim console As IO.TextWriter = System.Console.Out
             System.Console.SetOut(printed)
             Try
-                UI.ClickLink(main, "LinkLabel3")
+                UI.ClickLink(main, "lnkResetPasscode")
                 Assert.True(UI.WaitFor(Function() printed.ToString().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length = 2))
             Finally
                 System.Console.SetOut(console)
@@ -149,14 +149,14 @@ Public Class MainWindowTests
     <Fact>
     Public Sub APasscodeTheServerRefusesIsShownAsNotSet()
         Using main As frmMain = OpenWithTwoUsersTicked()
-            UI.ClickLink(main, "LinkLabel2")
+            UI.ClickLink(main, "lnkGeneratePasscode")
             ' Henry's group takes six digits or more, so the server refuses the shared four-digit code for him.
             UI.Field(Of ListBox)(main, "lstGroups").SelectedIndex = 2
-            Dim users As ListView = UI.Field(Of ListView)(main, "ListView1")
+            Dim users As ListView = UI.Field(Of ListView)(main, "userList")
             Assert.True(UI.WaitFor(Function() users.Items.Count = 1))
             users.Items(0).Checked = True
-            UI.Field(Of Button)(main, "Button2").PerformClick()
-            UI.ClickLink(main, "LinkLabel3")
+            UI.Field(Of Button)(main, "btnPasscodeNext").PerformClick()
+            UI.ClickLink(main, "lnkResetPasscode")
             Assert.True(UI.WaitFor(Function() ResetRows(main).All(Function(r) r(2).StartsWith("Passcode"))))
             Assert.Equal({"Passcode Set Successfully.", "Passcode Set Successfully.", "Passcode Not Set. [Error 4905] Passcode does not meet the group's passcode rules"},
                          ResetRows(main).Select(Function(r) r(2)).ToArray())
@@ -166,12 +166,12 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ExportIsRefusedBeforeAResetAndWritesTheCsvAfterIt()
         Using main As frmMain = OpenWithTwoUsersTicked()
-            UI.ClickLink(main, "LinkLabel5")
+            UI.ClickLink(main, "lnkUniquePasscodes")
             Dim exportIcon As PictureBox = UI.Field(Of PictureBox)(main, "exportIcon")
             Dim click As Action = Sub() GetType(Control).GetMethod("OnClick", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(exportIcon, {EventArgs.Empty})
             Assert.Contains("Please click 'Reset Passcode' to run tool before exporting results.", UI.MessagesShown(click))
 
-            UI.ClickLink(main, "LinkLabel3")
+            UI.ClickLink(main, "lnkResetPasscode")
             Assert.True(UI.WaitFor(Function() ResetRows(main).All(Function(r) r(2) = "Passcode Set Successfully.")))
             Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".csv")
             Assert.Contains("Results Exported to " & file, UI.MessagesShown(Sub() UI.SaveAs(file, click)))
