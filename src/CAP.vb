@@ -40,7 +40,7 @@ Partial Public Class Interop
                 Try
                     Dim i As Integer
                     i = 0
-                    Dim commands, userRoot, callRoot, callcenterRoot As XmlNodeList
+                    Dim userRoot, callRoot, callcenterRoot As XmlNodeList
                     Dim userID, userTypeName, userUID, CallcenterID, protocolCallID, extTrackingID As String
                     Dim _CallID As Integer
                     Dim _State As CAP.CallState
@@ -98,7 +98,6 @@ Partial Public Class Interop
                     ' SelectNodes returns every match in the document. Each loop below overwrites
                     ' its variables, so when several user, call or callCenter nodes arrive, the
                     ' last one wins.
-                    commands = xml.SelectNodes("/BroadsoftDocument/command/commandData")
                     userRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user")
                     callRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/call")
                     callcenterRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/call/callCenter")
@@ -428,7 +427,7 @@ Partial Public Class Interop
                     ' The 0 converts to False, so the response counts as failed unless the message
                     ' check below sets it.
                     Dim Result As Boolean = 0
-                    Dim commands, userRoot, resultRoot, failroot, actionRoot As XmlNodeList
+                    Dim userRoot, resultRoot, failroot, actionRoot As XmlNodeList
                     ' Only the last action element's actionType is kept.
                     actionRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/action")
                     Dim userTypeName, userUID, CallID, actionType As String
@@ -455,7 +454,6 @@ Partial Public Class Interop
                         Raise(CAPHeartBeatEvent, Me, "Heart Beat")
                     End If
 
-                    commands = xml.SelectNodes("/BroadsoftDocument/command/commandData")
                     userRoot = xml.SelectNodes("/BroadsoftDocument/command/commandData/user")
                     For Each subnode As XmlNode In userRoot
                         For i = 0 To subnode.Attributes.Count - 1

@@ -32,7 +32,6 @@ Partial Public Class Interop
 
                     Dim i As Integer = 0
 
-                    Dim getUsername As Boolean = False
                     ' The XPath paths are absolute and case-sensitive. A document whose root is
                     ' not BroadsoftDocument yields empty lists, and no event is raised.
                     Dim command As Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData")
@@ -113,7 +112,6 @@ Partial Public Class Interop
                     For Each xn As Xml.XmlNode In failure
                         For i = 0 To xn.Attributes.Count - 1
                             If xn.Attributes.Item(i).Name = "failureCause" Then
-                                getUsername = True
                                 Raise(AppErrorEvent, New Object() {Me, "ProfileUpdate", xn.Attributes.Item(i).Value})
                             End If
                         Next i
@@ -122,9 +120,6 @@ Partial Public Class Interop
                     ' The check is exact and case-sensitive. Any other userType raises nothing
                     ' apart from failure errors.
                     If userType = "CallClient" Then
-
-                        Dim loggedInUserUid As String = UserUID
-                        Dim loggedInUserID As String = userId
 
                         For Each xn As Xml.XmlNode In User
                             For i = 0 To xn.ChildNodes.Count - 1
@@ -247,14 +242,11 @@ Partial Public Class Interop
                     Dim i As Integer = 0
 
                     Dim userId As String = ""
-                    Dim sessionId As String = ""
                     Dim userType As String = ""
-                    Dim getUsername As Boolean = False
                     Dim command As Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData")
                     Dim User As Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData/user")
                     Dim conferenceXMLList As Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/conference")
                     Dim callInList As Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData/user/conference/callIn")
-                    Dim sessionUid As String = ""
                     Dim userUid As String = ""
                     Dim offHook As Boolean = False
                     Dim maxCalls As String = ""
@@ -289,20 +281,13 @@ Partial Public Class Interop
                     For Each xn As Xml.XmlNode In failure
                         For i = 0 To xn.Attributes.Count - 1
                             If xn.Attributes.Item(i).Name = "failureCause" Then
-                                getUsername = True
                                 Raise(AppErrorEvent, New Object() {Me, "SessionUpdate", xn.Attributes.Item(i).Value})
                             End If
                         Next i
                     Next
 
-                    Dim cpeControl As String = ""
-                    Dim selfCareUrl As String = ""
                     If userType = "CallClient" Then
 
-                        sessionUid = userUid
-                        sessionId = userId
-                        selfCareUrl = ""
-                        cpeControl = ""
                         For Each xn As Xml.XmlNode In User
                             For i = 0 To xn.ChildNodes.Count - 1
                                 ' With Option Strict Off this converts the text implicitly. "true"

@@ -7,7 +7,6 @@ Partial Public Class Interop
                 Try
 
                     Dim count As Integer = 0
-                    Dim errorFound As Boolean = False
                     ' Every XPath here is absolute, so only a document rooted at BroadsoftDocument
                     ' matches. Any other root leaves all lists empty and no event is raised.
                     Dim commandData As System.Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData")
@@ -53,7 +52,6 @@ Partial Public Class Interop
                         For count = 0 To xmlUser.Attributes.Count - 1
                             Select Case xmlUser.Attributes.Item(count).Name
                                 Case "failureCause"
-                                    errorFound = True
                                     Raise(AppErrorEvent, Me, "SessionUpdate", xmlUser.Attributes.Item(count).Value)
                             End Select
                         Next
@@ -121,7 +119,6 @@ Partial Public Class Interop
                 Try
 
                     Dim count As Integer = 0
-                    Dim errorFound As Boolean = False
                     Dim version As String
                     Dim commandData As System.Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData")
                     ' If capVersionResponse appears more than once, the last one wins.

@@ -274,7 +274,6 @@ Partial Public Class Interop
                             ' Splitting on ":" leaves the address in part 0 when the local
                             ' endpoint is written as address:port.
                             Dim endPointParts() As String = Split(tcpConn.Client.LocalEndPoint.ToString, ":")
-                            Dim addressParts() As String = Split(endPointParts(0), ".")
                             xmlns = endPointParts(0) & "--" & SessionKey
                             'startListening
                             isConnected = True
@@ -371,8 +370,6 @@ Partial Public Class Interop
 
             Private Sub Client_AuthenticationRequestImpl(ByVal SessionID As String, ByVal nodes As System.Xml.XmlNodeList)
                 Try
-                    Dim numberOfRecords As Integer = 0
-                    Dim rand As New Random
                     Dim userId As String = ""
                     Dim nonce As String = ""
                     For Each mainNode As System.Xml.XmlNode In nodes

@@ -72,7 +72,7 @@ Partial Public Class Interop
             Private Sub TCPSock_DataReceived(ByVal szData As String, ByVal dataavailable As Integer, ByVal dataread As Integer)
                 Try
                     'This event upon receiving a data calls the process XML funtion to determine what to do with it 
-                    Dim XMLBroadsoftDocument As String = "<BroadsoftDocument", XMLBroadsoftDocumentEnd As String = "</BroadsoftDocument>", XMLCommandEnd_Data As String = "</command>"
+                    Dim XMLBroadsoftDocumentEnd As String = "</BroadsoftDocument>"
 
                     'Clean string to be able to process using broadsoft format
                     If szData.Contains("<?xml version=""1.0"" encoding=""UTF-8""?>") Then

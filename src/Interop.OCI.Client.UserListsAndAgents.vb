@@ -238,7 +238,6 @@ Partial Public Class Interop
                     Dim tmpForwardToPhoneNumber As String = ""
                     ' This value is never filled or raised. Only isActive and forwardToPhoneNumber
                     ' reach subscribers.
-                    Dim textCallForwardingAddress As String = ""
 
                     For Each node As XmlNode In nodes
                         Select Case node.Name

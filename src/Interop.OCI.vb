@@ -315,7 +315,6 @@ Partial Public Class Interop
                 Try
                     Dim l_isActive As Boolean = False
                     Dim l_forwardToPhoneNumber As String = ""
-                    Dim l_isRingSplashActive As Boolean = False
 
                     Dim myNode As System.Xml.XmlNode
                     For Each myNode In nodes

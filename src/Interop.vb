@@ -531,7 +531,6 @@ Partial Public Class Interop
                 Try
                     Dim x As Integer = 0
                     Dim errExist As Boolean = False
-                    Dim Nodes As System.Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData")
                     Dim vNodes As System.Xml.XmlNodeList = xml.SelectNodes("/BroadsoftDocument/command/commandData/user")
                     Dim eNodes As System.Xml.XmlNodeList
                     Dim Username As String = ""

@@ -69,7 +69,7 @@ Partial Public Class OCI
                             ' relies on the server writing that attribute next. If type is the
                             ' last attribute, the index is out of range and the general handler
                             ' below reports that instead of the error.
-                            Dim _errCode As String = _command.Attributes.Item(_attributecount + 1).Value.ToString
+                            Dim _errCode As String = _command.Attributes.Item(_attributecount + 1).Value
                             Dim _errSummary As String = ""
                             For _cnt = 0 To _command.ChildNodes.Count - 1
                                 If _command.ChildNodes.Item(_cnt).Name = "summary" Then
