@@ -12,8 +12,8 @@ Partial Public Class Interop
             ''' event. The return type is Object, so callers receive a boxed Boolean.
             ''' </summary>
             Public Function UserAnonymousCallRejectionModifyRequest(ByVal isActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(Username, xmlns, isActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(Username, xmlns, isActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -24,8 +24,8 @@ Partial Public Class Interop
             ''' This is the same request made for the given user instead of the Username field.
             ''' </summary>
             Public Function UserAnonymousCallRejectionModifyRequest(ByVal _Username As String, ByVal isActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(_Username, xmlns, isActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserAnonymousCallRejectionModifyRequest(_Username, xmlns, isActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -68,8 +68,8 @@ Partial Public Class Interop
             ''' UserCallForwardingAlwaysGetResponse event.
             ''' </summary>
             Public Function UserCallForwardingAlwaysGetRequest()
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -77,8 +77,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingAlwaysGetRequest(ByVal _Username As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(_Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingAlwaysGetRequest(_Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -90,16 +90,16 @@ Partial Public Class Interop
             ''' field in one request.
             ''' </summary>
             Public Function UserCallForwardingAlwaysModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
                 End If
             End Function
             Public Function UserCallForwardingAlwaysModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -110,8 +110,8 @@ Partial Public Class Interop
             ''' This builds the same request as the overload above that takes userid.
             ''' </summary>
             Public Function new_UserCallForwardingAlwaysModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal isRingSplashActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingAlwaysModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, isRingSplashActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -164,8 +164,8 @@ Partial Public Class Interop
             ''' handled by Client_UserCallForwardingNoAnswerGetResponse13mp16.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerGetRequest13mp16()
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -173,8 +173,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingNoAnswerGetRequest13mp16(ByVal _Username As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(_Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerGetRequest13mp16(_Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -186,8 +186,8 @@ Partial Public Class Interop
             ''' number out of the request.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal numberOfRings As Integer)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, numberOfRings)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, numberOfRings)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -198,8 +198,8 @@ Partial Public Class Interop
             ''' This sends active state and target number for the given user without a ring count.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -210,8 +210,8 @@ Partial Public Class Interop
             ''' This sends all three no-answer values for the Username field.
             ''' </summary>
             Public Function UserCallForwardingNoAnswerModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal numberOfRings As Integer)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -223,8 +223,8 @@ Partial Public Class Interop
             ''' an explicit user.
             ''' </summary>
             Public Function new_UserCallForwardingNoAnswerModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String, ByVal numberOfRings As Integer)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingNoAnswerModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber, numberOfRings)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -273,8 +273,8 @@ Partial Public Class Interop
             ''' UserCallForwardingBusyGetResponseEvent.
             ''' </summary>
             Public Function UserCallForwardingBusyGetRequest()
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -282,8 +282,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingBusyGetRequest(ByVal _Username As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(_Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingBusyGetRequest(_Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -294,8 +294,8 @@ Partial Public Class Interop
             ''' There is no ring-splash argument here, unlike the always-forwarding request.
             ''' </summary>
             Public Function UserCallForwardingBusyModifyRequest(ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(Username, xmlns, isActive, forwardToPhoneNumber)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -303,8 +303,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserCallForwardingBusyModifyRequest(ByVal userid As String, ByVal isActive As Boolean, ByVal forwardToPhoneNumber As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCallForwardingBusyModifyRequest(userid, xmlns, isActive, forwardToPhoneNumber)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -344,8 +344,8 @@ Partial Public Class Interop
             ''' UserDoNotDisturbGetResponseEvent.
             ''' </summary>
             Public Function UserDoNotDisturbGetRequest()
-                Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbGetRequest(Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserDoNotDisturbGetRequest(Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -353,8 +353,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserDoNotDisturbGetRequest(ByVal _Username As String)
-                Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbGetRequest(_Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserDoNotDisturbGetRequest(_Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -366,8 +366,8 @@ Partial Public Class Interop
             ''' changing only one.
             ''' </summary>
             Public Function UserDoNotDisturbModifyRequest(ByVal isActive As Boolean, ByVal isRingSplashActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(Username, xmlns, isActive, isRingSplashActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(Username, xmlns, isActive, isRingSplashActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -375,8 +375,8 @@ Partial Public Class Interop
             End Function
 
             Public Function UserDoNotDisturbModifyRequest(ByVal _username As String, ByVal isActive As Boolean, ByVal isRingSplashActive As Boolean)
-                Dim xmlResponse As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(_username, xmlns, isActive, isRingSplashActive)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserDoNotDisturbModifyRequest(_username, xmlns, isActive, isRingSplashActive)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -417,8 +417,8 @@ Partial Public Class Interop
             ''' Username field.
             ''' </summary>
             Public Function UserCommPilotExpressGetRequest()
-                Dim xmlResponse As String = XMLResp.OCI.UserCommPilotExpressGetRequest(Username, xmlns)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCommPilotExpressGetRequest(Username, xmlns)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
@@ -434,8 +434,8 @@ Partial Public Class Interop
                 ' All values go through positionally in the declared order. Most are Strings, so
                 ' swapping two arguments still compiles and writes the values into the wrong
                 ' fields.
-                Dim xmlResponse As String = XMLResp.OCI.UserCommPilotExpressModifyRequest(Username, xmlns, profile, aio_additionalPhoneNumberToRing, aio_bs_action, aio_bs_forwardingPhoneNumber, aio_nas_action, aio_nas_forwardingPhoneNumber, aooo_ic_action, aooo_ic_forwardingPhoneNumber, aooo_icn_sendEmail, aooo_icn_emailAddress, bs_ic_sendCallsToVoiceMailExceptExcludedNumbers, bs_ic_excludedPhoneNumber01, bs_ic_excludedPhoneNumber02, bs_ic_excludedPhoneNumber03, bs_ic_forwardExcludedNumbersTo, bs_vmn_sendEmail, bs_vmn_emailAddress, una_ic_sendCallsToVoiceMailExceptExcludedNumbers, una_ic_excludedPhoneNumber01, una_ic_excludedPhoneNumber02, una_ic_excludedPhoneNumber03, una_ic_forwardExcludedNumbersTo, una_voiceMailGreeting)
-                If SendData(xmlResponse) = True Then
+                Dim request As String = XMLResp.OCI.UserCommPilotExpressModifyRequest(Username, xmlns, profile, aio_additionalPhoneNumberToRing, aio_bs_action, aio_bs_forwardingPhoneNumber, aio_nas_action, aio_nas_forwardingPhoneNumber, aooo_ic_action, aooo_ic_forwardingPhoneNumber, aooo_icn_sendEmail, aooo_icn_emailAddress, bs_ic_sendCallsToVoiceMailExceptExcludedNumbers, bs_ic_excludedPhoneNumber01, bs_ic_excludedPhoneNumber02, bs_ic_excludedPhoneNumber03, bs_ic_forwardExcludedNumbersTo, bs_vmn_sendEmail, bs_vmn_emailAddress, una_ic_sendCallsToVoiceMailExceptExcludedNumbers, una_ic_excludedPhoneNumber01, una_ic_excludedPhoneNumber02, una_ic_excludedPhoneNumber03, una_ic_forwardExcludedNumbersTo, una_voiceMailGreeting)
+                If SendData(request) = True Then
                     Return True
                 Else
                     Return False
