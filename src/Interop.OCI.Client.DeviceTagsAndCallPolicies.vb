@@ -457,20 +457,20 @@ Partial Public Class Interop
                                 placedCallLogsList.Rows.Add(row)
 
                             Case "received"
-                                Dim rows As DataRow = receivedCallLogsList.NewRow
-                                rows(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
-                                rows(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
-                                rows(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
-                                rows(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
-                                receivedCallLogsList.Rows.Add(rows)
+                                Dim receivedRow As DataRow = receivedCallLogsList.NewRow
+                                receivedRow(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
+                                receivedRow(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                receivedRow(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
+                                receivedRow(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
+                                receivedCallLogsList.Rows.Add(receivedRow)
 
                             Case "missed"
-                                Dim rowz As DataRow = missedCallLogsList.NewRow
-                                rowz(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
-                                rowz(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
-                                rowz(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
-                                rowz(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
-                                missedCallLogsList.Rows.Add(rowz)
+                                Dim missedRow As DataRow = missedCallLogsList.NewRow
+                                missedRow(0) = If(nd.SelectSingleNode("countryCode")?.InnerXml, "")
+                                missedRow(1) = If(nd.SelectSingleNode("phoneNumber")?.InnerXml, "")
+                                missedRow(2) = If(nd.SelectSingleNode("name")?.InnerXml, "")
+                                missedRow(3) = If(nd.SelectSingleNode("time")?.InnerXml, "")
+                                missedCallLogsList.Rows.Add(missedRow)
 
                         End Select
                     Next

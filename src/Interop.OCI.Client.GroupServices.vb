@@ -322,8 +322,8 @@ Partial Public Class Interop
                     ' row, and the two counters below place the n-th scheduleType and n-th
                     ' scheduleLevel into row n. This relies on the reply listing each name no
                     ' later than its type and level.
-                    Dim x1 As Integer = 0
-                    Dim y1 As Integer = 0
+                    Dim typeIndex As Integer = 0
+                    Dim levelIndex As Integer = 0
 
                     For Each node As XmlNode In nodes
                         Select Case node.Name
@@ -335,13 +335,13 @@ Partial Public Class Interop
                                 ' If a scheduleType arrives before any scheduleName, Rows.Item
                                 ' throws. The catch below then drops the whole reply and raises no
                                 ' event.
-                                table.Rows.Item(x1).Item(1) = node.InnerXml
-                                x1 += 1
+                                table.Rows.Item(typeIndex).Item(1) = node.InnerXml
+                                typeIndex += 1
                             Case "scheduleLevel"
-                                ' This counter advances on its own, separate from x1, so a missing
+                                ' This counter advances on its own, separate from typeIndex, so a missing
                                 ' scheduleLevel shifts every later level up by one row.
-                                table.Rows.Item(y1).Item(2) = node.InnerXml
-                                y1 += 1
+                                table.Rows.Item(levelIndex).Item(2) = node.InnerXml
+                                levelIndex += 1
                         End Select
                     Next
                     ' Rows whose type or level never arrived still hold DBNull in those cells.
