@@ -247,10 +247,10 @@ Public Class frmMain
         ' At least one user must be selected before moving to the passcode tab.
         If listOfSelectedUsers.Count = 0 Then
             MsgBox("Please select users first.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Select Users")
-            tabControl1.SelectTab(0)
+            tabControl1.SelectTab(tabUsers)
             Exit Sub
         Else
-            tabControl1.SelectTab(1)
+            tabControl1.SelectTab(tabPasscode)
         End If
 
     End Sub
@@ -323,7 +323,7 @@ Public Class frmMain
     Private Sub btnPasscodeNext_Click(sender As Object, e As EventArgs) Handles btnPasscodeNext.Click
         ' "****" is the label's initial text and marks that no shared code has been generated yet.
         If Not lblPassCode.Text = "****" Then
-            tabControl1.SelectTab(2)
+            tabControl1.SelectTab(tabReset)
         Else
             MsgBox("Please Generate a Passcode.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Generate Passcode")
         End If
@@ -368,7 +368,7 @@ Public Class frmMain
         resetRun = False
         If listOfSelectedUsers.Count = 0 Then
             MsgBox("Please select users first.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Select Users")
-            tabControl1.SelectTab(0)
+            tabControl1.SelectTab(tabUsers)
         Else
             If UniquePasscode = True Then
                 For Each user As String In listOfSelectedUsers
@@ -382,7 +382,7 @@ Public Class frmMain
             Else
                 If lblPassCode.Text = "****" Then
                     MsgBox("Please Generate a Passcode.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Generate Passcode")
-                    tabControl1.SelectTab(1)
+                    tabControl1.SelectTab(tabPasscode)
                 Else
                     For Each user As String In listOfSelectedUsers
                         Dim listitem As New ListViewItem(user)
@@ -446,6 +446,6 @@ Public Class frmMain
     Private Sub lnkUniquePasscodes_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkUniquePasscodes.LinkClicked
         ' Unique mode: the reset tab's Enter handler generates one code per user.
         UniquePasscode = True
-        tabControl1.SelectTab(2)
+        tabControl1.SelectTab(tabReset)
     End Sub
 End Class
