@@ -56,12 +56,7 @@ Partial Public Class Interop
             Private Username As String = ""
             Private Password As String = ""
             Private UID As String = ""
-            Private Server As String = ""
-            Private ServerPort As String = ""
             Private WithEvents SessionTimer As New Timers.Timer
-            Private LargeBuff As Boolean = False
-            Private ProcessBuffer As New StringBuilder()
-            Private ProcessThread As Threading.Thread
             Private XMLBuffer As String = ""
             Private ConnectionExceptionMessage As String
             Private loginUserType As UserType

@@ -19,7 +19,6 @@ Partial Public Class Interop
             ''' Decodes the reads of tcpConn, keeping a character split across two reads.
             ''' </summary>
             Private Shared ReadDecoder As System.Text.Decoder
-            Private ProcessThread As System.Threading.Thread
             Private SessionDT As DataTable
             ''' <summary>
             ''' Public and Shared, so any code can read or change it without a Client instance. It

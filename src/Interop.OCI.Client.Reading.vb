@@ -10,7 +10,6 @@ Partial Public Class Interop
         Partial Public Class Client
 
             Dim m_r17 As Boolean = False
-            Private ProcessBuffer As New StringBuilder
             Dim Licensed As Boolean = False, Username As String = "", Password As String = "", UID As String = "", Server As String = "", Port As String = ""
             Dim RandomClass As New Random
             Dim SessionKey As Integer = RandomClass.Next(7000, 8000)
@@ -28,8 +27,6 @@ Partial Public Class Interop
             Public Event GroupMusicOnHoldGetInstanceResponse16 As GroupMusicOnHoldGetInstanceResponse16EventHandler
 
 
-            'Private Variable to hold if large buffer
-            Dim LargeBuff As Boolean = False
             'Private to hold non processed Buffer 
             Dim XMLBuffer As String = ""
             Private Sub Raise(ByVal [event] As [Delegate], ByVal ParamArray data As Object())
